@@ -428,7 +428,7 @@ Public Class MainForm
                     NodeWork = NodeList_draw_parammeters.Item(index)
 
                     RC = 1008
-                    Dim id As String = NodeWork.Attributes.Item("id").Value
+                    Dim id As String = NodeWork.Attributes("id").Value
                     ' Ids other than the two cases are ignored. A draw_parameters element without
                     ' an id attribute throws here, with code 1008.
                     Select Case id
@@ -1247,6 +1247,37 @@ Public Class MainForm
     End Sub
 
     '
+    ' レイヤーパネルの表示処理
+    '
+    Private Sub SetLayerPanel(ByVal CurrentNo As Integer)
+        ' The top layer is shown first and the background (index 0) last.
+        LayerTable.SuspendLayout()
+        LayerTable.Controls.Clear()
+        LayerTable.RowStyles.Clear()
+        LayerTable.RowCount = LayerList.Count
+        LayerTable.Height = 0
+        For ix As Integer = LayerList.Count - 1 To 0 Step -1
+            Dim LayerInfo As LAYER_OBJECT = LayerList(ix)
+            ' A new button has no Tag yet; it is wired to its layer's draw only once.
+            If LayerInfo.LayerButton.Tag Is Nothing Then
+                LayerInfo.LayerButton.Tag = LayerInfo.LayerForm
+                LayerInfo.LayerButton.Text = "レイヤー描画"
+                LayerInfo.LayerButton.Dock = DockStyle.Fill
+                LayerInfo.LayerForm.Dock = DockStyle.Fill
+                AddHandler LayerInfo.LayerButton.Click, AddressOf LayerInfo.LayerForm.GetPropertyForm.DrawButton_Click
+            End If
+            LayerTable.RowStyles.Add(New RowStyle(SizeType.Absolute, LayerInfo.LayerForm.Height + LayerInfo.LayerForm.Margin.Vertical))
+            LayerTable.Height += LayerInfo.LayerForm.Height + LayerInfo.LayerForm.Margin.Vertical
+            LayerTable.Controls.Add(LayerInfo.LayerForm, 0, LayerList.Count - 1 - ix)
+            LayerTable.Controls.Add(LayerInfo.LayerButton, 1, LayerList.Count - 1 - ix)
+        Next
+        LayerTable.ResumeLayout()
+
+        ' The layer becomes current as a click on it makes it.
+        InvokeOnClick(LayerList(CurrentNo).LayerForm, EventArgs.Empty)
+    End Sub
+
+    '
     ' 画像のドラック処理
     '
     Private Sub picCamouflage_MouseMove(sender As Object, e As MouseEventArgs) Handles picCamouflage.MouseMove
@@ -1520,7 +1551,7 @@ Public Class MainForm
                 ' Layers are ordered by their level attribute, not by their order in the document.
                 ' A repeated level makes SortedList.Add throw, and a non-numeric level fails CInt;
                 ' both end in the catch with code 3007.
-                SortedList_Layer.Add(CInt(LayerNode.Attributes.Item("level").Value), LayerNode)
+                SortedList_Layer.Add(CInt(LayerNode.Attributes("level").Value), LayerNode)
             Next
 
             ' 先頭レイヤーは背景レイヤーであることが必須
@@ -1528,7 +1559,7 @@ Public Class MainForm
             ' SortedList.Item(0) looks up the key 0, not the first position. A layer with
             ' level="0" must therefore exist and be typed "background". A missing level 0 throws
             ' and is reported with code 3008.
-            If SortedList_Layer.Item(0).Attributes.Item("type").Value <> "background" Then
+            If SortedList_Layer.Item(0).Attributes("type").Value <> "background" Then
                 Throw New ApplicationException
             End If
 
@@ -1630,7 +1661,7 @@ Public Class MainForm
                     ' セルサイズ統一属性
                     workErrorCode = 3018
                     ' Digital layers need the unify attribute; only "yes" checks the box.
-                    Dim UnifyFlag As String = layerPrpty("cell_size").Attributes.Item("unify").Value
+                    Dim UnifyFlag As String = layerPrpty("cell_size").Attributes("unify").Value
                     If UnifyFlag = "yes" Then
                         ncolor.chkCellSize.Checked = True
                     Else
@@ -1649,7 +1680,7 @@ Public Class MainForm
                     Dim PtnSortedList As New SortedList(Of Integer, XmlNode)
 
                     For Each sNode As XmlNode In ProWork.ChildNodes
-                        PtnSortedList.Add(CInt(sNode.Attributes.Item("no").Value), sNode)
+                        PtnSortedList.Add(CInt(sNode.Attributes("no").Value), sNode)
                     Next
 
                     ImgConv = New ImageConverter
@@ -1681,7 +1712,7 @@ Public Class MainForm
 
                                     If PtrnWork.ChildNodes.Item(ix).InnerText <> "*noimage" Then
 
-                                        ptn.ImageName = PtrnWork.ChildNodes.Item(ix).Attributes.Item("name").Value
+                                        ptn.ImageName = PtrnWork.ChildNodes.Item(ix).Attributes("name").Value
                                         ImageData = PtrnWork.ChildNodes.Item(ix).InnerText
                                         ' ImgInfo exists only when the file has an image node.
                                         ' CamoData_Save writes that node whenever at least one
@@ -1710,17 +1741,17 @@ Public Class MainForm
                                     workErrorCode = 3024
                                     ' Only "yes" checks a flip or rotate box; any other value
                                     ' leaves the box as it is.
-                                    If PtrnWork.ChildNodes.Item(ix).Attributes.Item("flip_lr").Value = "yes" Then
+                                    If PtrnWork.ChildNodes.Item(ix).Attributes("flip_lr").Value = "yes" Then
                                         ptn.chkRndReverseLR.Checked = True
                                     End If
 
                                     workErrorCode = 3025
-                                    If PtrnWork.ChildNodes.Item(ix).Attributes.Item("flip_ud").Value = "yes" Then
+                                    If PtrnWork.ChildNodes.Item(ix).Attributes("flip_ud").Value = "yes" Then
                                         ptn.chkRndReverseUD.Checked = True
                                     End If
 
                                     workErrorCode = 3026
-                                    If PtrnWork.ChildNodes.Item(ix).Attributes.Item("rotate").Value = "yes" Then
+                                    If PtrnWork.ChildNodes.Item(ix).Attributes("rotate").Value = "yes" Then
                                         ptn.chkRndRotate.Checked = True
                                     End If
 

@@ -458,6 +458,8 @@ Public Class PropertyForm
     ' 説明　 : 値を変更時、トラックバー（スライドバー）を変更する
     '
     Private Sub numCamoSize_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numCamoSize.ValueChanged
+        ' While InitializeComponent runs, MyMainForm is not set yet and the bar keeps its designer value.
+        If MyMainForm Is Nothing Then Exit Sub
         barCamoSize.Value = Convert.ToInt32(numCamoSize.Value)
     End Sub
 
@@ -466,6 +468,8 @@ Public Class PropertyForm
     ' 説明　 : 値を変更時、トラックバー（スライドバー）を変更する
     '
     Private Sub numFillRatio_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numFillRatio.ValueChanged
+        ' While InitializeComponent runs, MyMainForm is not set yet and the bar keeps its designer value.
+        If MyMainForm Is Nothing Then Exit Sub
         barFillRatio.Value = Convert.ToInt32(numFillRatio.Value)
     End Sub
 
@@ -474,6 +478,8 @@ Public Class PropertyForm
     ' 説明　 : 値を変更時、トラックバー（スライドバー）を変更する
     '
     Private Sub numCellSize_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numCellSize.ValueChanged
+        ' While InitializeComponent runs, MyMainForm is not set yet and the bar keeps its designer value.
+        If MyMainForm Is Nothing Then Exit Sub
         barCellSize.Value = Convert.ToInt32(numCellSize.Value)
     End Sub
 
@@ -986,6 +992,29 @@ Public Class PropertyForm
         While Continent.Count <> FinalCount
             AttackNeighbour()
         End While
+    End Sub
+
+    '
+    ' 概要　 : 植民処理
+    ' 説明　 : 各セルを領土とし、それぞれに独立した国を建てる
+    '
+    Private Sub ColonizeLand(ByVal ImageHaba As Integer, ByVal ImageTakasa As Integer)
+        ' The FieldsX by FieldsY grid covers GenerateMap's canvas, margin included.
+        Dim DomainHaba As Single = CSng(ImageHaba + 60) / FieldsX
+        Dim DomainTakasa As Single = CSng(ImageTakasa + 60) / FieldsY
+        For X As Integer = 0 To FieldsX - 1
+            For Y As Integer = 0 To FieldsY - 1
+                Dim NewDomain As New Domain(X, Y)
+                NewDomain.Bounds = New RectangleF(X * DomainHaba, Y * DomainTakasa, DomainHaba, DomainTakasa)
+                Dim NewCountry As New Country
+                NewCountry.HomeLand = NewDomain
+                NewCountry.Territory.Add(NewDomain)
+                NewCountry.MapColour = RandomColour()
+                NewDomain.Owner = NewCountry
+                Domains(X, Y) = NewDomain
+                Continent.Add(NewCountry)
+            Next
+        Next
     End Sub
 
     '
