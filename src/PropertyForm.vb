@@ -171,9 +171,11 @@ Public Class PropertyForm
         NewRow("TypeID") = 3
         NewRow("TypeName") = "パターン迷彩"
         LayerTypeList.Rows.Add(NewRow)
-        cmbLayerType.DataSource = LayerTypeList
+        ' The members are set before the source: Mono raises no SelectedValueChanged when
+        ' ValueMember is set, so binding last gives the normal type its TypeID at once.
         cmbLayerType.DisplayMember = "TypeName"
         cmbLayerType.ValueMember = "TypeID"
+        cmbLayerType.DataSource = LayerTypeList
         '通常迷彩を表示
         PropertyPanel1.Visible = True
         Me.Height = PropertyPanel1.Top + PropertyPanel1.Height
