@@ -1072,7 +1072,9 @@ Public Class PropertyForm
         End Using
 
         Using g As Graphics = Graphics.FromImage(map)
-            g.InterpolationMode = InterpolationMode.HighQualityBilinear
+            ' Bilinear, not HighQualityBilinear: Mono's libgdiplus enlarges with the high-quality
+            ' modes as nearest neighbour, which leaves the blocks unblurred.
+            g.InterpolationMode = InterpolationMode.Bilinear
             ' Cleared black first, so any pixel the upscale leaves uncovered stays black.
             g.Clear(Color.Black)
             g.PixelOffsetMode = PixelOffsetMode.Half
