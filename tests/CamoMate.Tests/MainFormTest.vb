@@ -1,0 +1,95 @@
+Imports System.Reflection
+Imports CamoMate
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program's main window as the start does: the My.Forms default instance, loaded in
+''' an empty folder of its own. Each test gets a new window, closed without a prompt afterwards.
+''' </summary>
+Public MustInherit Class MainFormTest
+    Implements IDisposable
+
+    Protected Main As MainForm
+    Protected Folder As String
+
+    Protected Sub New()
+        Me.New(True)
+    End Sub
+
+    Protected Sub New(startNow As Boolean)
+        Folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Folder)
+        Directory.SetCurrentDirectory(Folder)
+        If startNow Then Start()
+    End Sub
+
+    Protected Sub Start()
+        Global.CamoMate.My.MyProject.Forms.MainForm = Nothing
+        Main = Global.CamoMate.My.MyProject.Forms.MainForm
+        Main.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Main IsNot Nothing AndAlso Not Main.IsDisposed Then
+            Main.DataSaved = True
+            Main.Close()
+        End If
+        Global.CamoMate.My.MyProject.Forms.MainForm = Nothing
+    End Sub
+
+    ''' <summary>Calls a member that the form's own events call, public or not.</summary>
+    Protected Shared Function Run(target As Object, name As String, ParamArray args() As Object) As Object
+        Dim m As MethodInfo = target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+        Return m.Invoke(target, args)
+    End Function
+
+    ''' <summary>
+    ''' Runs an action that opens modal dialogs and answers each with the result. Returns the
+    ''' captions of the dialogs, in order, with the message of each message box after a "|".
+    ''' </summary>
+    Protected Shared Function Answer(result As DialogResult, action As Action, Optional onDialog As Action(Of Form) = Nothing) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If f.Modal AndAlso f.Visible AndAlso f.Tag IsNot "answered" Then
+                                       f.Tag = "answered"
+                                       Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                       seen.Add(f.Text & If(text Is Nothing, "", "|" & CStr(text.GetValue(f))))
+                                       If onDialog IsNot Nothing Then onDialog(f)
+                                       If f.Visible Then f.DialogResult = result
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Protected Function Layer(name As String) As MainForm.LAYER_OBJECT
+        Return Main.LayerList.First(Function(l) l.LayerForm.GetLayerName = name)
+    End Function
+
+    Protected Function LayerNames() As String
+        Return String.Join(",", Main.LayerList.Select(Function(l) l.LayerForm.GetLayerName))
+    End Function
+
+    ''' <summary>Counts the pixels of a bitmap that are not fully transparent.</summary>
+    Protected Shared Function Opaque(b As Bitmap) As Integer
+        Dim n As Integer = 0
+        For y As Integer = 0 To b.Height - 1
+            For x As Integer = 0 To b.Width - 1
+                If b.GetPixel(x, y).A > 0 Then n += 1
+            Next
+        Next
+        Return n
+    End Function
+
+End Class
