@@ -22,7 +22,7 @@ Public Class ColorPickForm
     Private PickerPointerW As Bitmap
     Private PickerPointerSize As Integer
     ''' <summary>
-    ''' Load sets this to the layer whose button is Enabled, and only ChangeCurLayer changes it
+    ''' Load sets this to the layer marked current, and only ChangeCurLayer changes it
     ''' afterwards. Every value handler and the copy, paste and reset buttons use it.
     ''' </summary>
     Private CurLayer As LayerColor
@@ -201,8 +201,9 @@ Public Class ColorPickForm
             NewLayerColor = New LayerColor(Me, LayerName, LayerBackColor)
             ColorList.Add(NewLayerColor)
             LyObj = _MyMainForm.LayerList.Item(j)
-            ' The layer whose button is Enabled is taken as current.
-            If LyObj.LayerButton.Enabled Then
+            ' The layer marked with the current colour is taken as current. Its button can't tell:
+            ' Mono reports every control of the main form disabled while this dialog is modal.
+            If LyObj.LayerForm.BackColor = _MyMainForm.picCurrentColor.BackColor Then
                 'カレントレイヤーのカラーチェンジャーを取得
                 CurLayer = NewLayerColor
                 CurLayer.SetCurrent(_MyMainForm.picCurrentColor.BackColor)
@@ -1069,11 +1070,12 @@ Public Class ColorPickForm
             End If
         Next
         txtHexRGB.Text = HexStr
-        If txtHexRGB.Text.Length = 6 Then
+        If HexStr.Length = 6 Then
             '6桁になったら値を更新
-            numRGB_R.Value = Convert.ToInt32(txtHexRGB.Text.Substring(0, 2), 16)
-            numRGB_G.Value = Convert.ToInt32(txtHexRGB.Text.Substring(2, 2), 16)
-            numRGB_B.Value = Convert.ToInt32(txtHexRGB.Text.Substring(4, 2), 16)
+            ' HexStr, not the box: each value's handler rewrites the box from the old channels.
+            numRGB_R.Value = Convert.ToInt32(HexStr.Substring(0, 2), 16)
+            numRGB_G.Value = Convert.ToInt32(HexStr.Substring(2, 2), 16)
+            numRGB_B.Value = Convert.ToInt32(HexStr.Substring(4, 2), 16)
         End If
     End Sub
 

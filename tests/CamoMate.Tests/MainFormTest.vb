@@ -59,7 +59,7 @@ Public MustInherit Class MainFormTest
                                        Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                                        seen.Add(f.Text & If(text Is Nothing, "", "|" & CStr(text.GetValue(f))))
                                        If onDialog IsNot Nothing Then onDialog(f)
-                                       If f.Visible Then f.DialogResult = result
+                                       If f.Visible Then f.DialogResult = If(result = DialogResult.None, DialogResult.Cancel, result)
                                    End If
                                Next
                            End Sub
