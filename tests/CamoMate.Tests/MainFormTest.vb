@@ -34,7 +34,7 @@ Public MustInherit Class MainFormTest
     Public Sub Dispose() Implements IDisposable.Dispose
         If Main IsNot Nothing AndAlso Not Main.IsDisposed Then
             Main.DataSaved = True
-            Main.Close()
+            Answer(DialogResult.No, AddressOf Main.Close)
         End If
         Global.CamoMate.My.MyProject.Forms.MainForm = Nothing
     End Sub
