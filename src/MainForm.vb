@@ -1487,16 +1487,6 @@ Public Class MainForm
 
         Dim workErrorCode As Integer
 
-        ' レイヤー一覧の初期化
-        For ix = 0 To Me.LayerList.Count - 1
-            Me.LayerList.Item(ix) = Nothing
-        Next
-
-        ' 未使用メモリの強制解放
-        System.GC.Collect()
-        System.GC.WaitForPendingFinalizers()
-        System.GC.Collect()
-
         ' ファイルの有無の確認
 
         If File.Exists(OpenFileName) = False Then
@@ -1574,6 +1564,18 @@ Public Class MainForm
                 ImgInfo = New ZipPicture
                 ImgInfo.Base64ToZip(ImageData)
             End If
+
+            ' The old layers are dropped only once the file has passed its checks, so a file
+            ' that is refused leaves the drawing as it was.
+            ' レイヤー一覧の初期化
+            For ix = 0 To Me.LayerList.Count - 1
+                Me.LayerList.Item(ix) = Nothing
+            Next
+
+            ' 未使用メモリの強制解放
+            System.GC.Collect()
+            System.GC.WaitForPendingFinalizers()
+            System.GC.Collect()
 
             ' ダイアログフォームの作成
             Me.LayerList = New List(Of LAYER_OBJECT)

@@ -59,7 +59,7 @@ Public MustInherit Class MainFormTest
                                        Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                                        seen.Add(f.Text & If(text Is Nothing, "", "|" & CStr(text.GetValue(f))))
                                        If onDialog IsNot Nothing Then onDialog(f)
-                                       If f.Visible Then f.DialogResult = If(result = DialogResult.None, DialogResult.Cancel, result)
+                                       If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.DialogResult = If(result = DialogResult.None, DialogResult.Cancel, result)
                                    End If
                                Next
                            End Sub
@@ -72,6 +72,15 @@ Public MustInherit Class MainFormTest
         End Try
         Return seen
     End Function
+
+    ''' <summary>Answers Mono's file dialog with a file name and, if given, a file type.</summary>
+    Protected Shared Sub ChooseFile(f As Form, fileName As String, Optional filterIndex As Integer = 0)
+        ' Of its plain combo boxes, the file type comes first and the file name second.
+        Dim boxes = f.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()
+        If filterIndex > 0 Then boxes(0).SelectedIndex = filterIndex - 1
+        boxes(1).Text = fileName
+        f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+    End Sub
 
     Protected Function Layer(name As String) As MainForm.LAYER_OBJECT
         Return Main.LayerList.First(Function(l) l.LayerForm.GetLayerName = name)
