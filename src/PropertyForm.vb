@@ -246,7 +246,7 @@ Public Class PropertyForm
         PtrnNo = PropertyPanel3.RowCount - 1
         Dim NewParm As New PatternParm(MyMainForm, Me, PtrnNo)
         Dim NewData As PATTERN_PARAMETERS
-        PropertyPanel3.Controls.Add(NewParm, PtrnNo, 0)
+        PropertyPanel3.Controls.Add(NewParm, 0, PtrnNo)
         '登録
         NewData.PatternNo = PtrnNo
         NewData.ThisParm = NewParm '画像更新時に再表示用
@@ -309,7 +309,7 @@ Public Class PropertyForm
                 TmpPtrnParmList.Add(delParm)
                 N += 1
                 delParm.PatternNo = N
-                PropertyPanel3.Controls.Add(delParm.ThisParm, N, 0)
+                PropertyPanel3.Controls.Add(delParm.ThisParm, 0, N)
             End If
         Next
         PtrnParmList = TmpPtrnParmList

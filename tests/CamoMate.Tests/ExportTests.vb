@@ -8,6 +8,7 @@ Public Class ExportTests
         Main.menuFile.ShowDropDown()
         Assert.True(item.Enabled)
         Main.menuFile.HideDropDown()
+        Main.SaveImageFolder = EmptyFolder()
         Answer(DialogResult.None, Sub() item.PerformClick(), Sub(f) ChooseFile(f, file, filterIndex))
         Return file
     End Function

@@ -48,6 +48,7 @@ Public MustInherit Class MainFormTest
     ''' <summary>
     ''' Runs an action that opens modal dialogs and answers each with the result. Returns the
     ''' captions of the dialogs, in order, with the message of each message box after a "|".
+    ''' Other dialogs go to onDialog where one is given, which then closes them.
     ''' </summary>
     Protected Shared Function Answer(result As DialogResult, action As Action, Optional onDialog As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
@@ -58,8 +59,11 @@ Public MustInherit Class MainFormTest
                                        f.Tag = "answered"
                                        Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                                        seen.Add(f.Text & If(text Is Nothing, "", "|" & CStr(text.GetValue(f))))
-                                       If onDialog IsNot Nothing Then onDialog(f)
-                                       If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.DialogResult = If(result = DialogResult.None, DialogResult.Cancel, result)
+                                       If onDialog IsNot Nothing AndAlso text Is Nothing Then
+                                           onDialog(f)
+                                       Else
+                                           f.DialogResult = If(result = DialogResult.None, DialogResult.Cancel, result)
+                                       End If
                                    End If
                                Next
                            End Sub
@@ -73,7 +77,11 @@ Public MustInherit Class MainFormTest
         Return seen
     End Function
 
-    ''' <summary>Answers Mono's file dialog with a file name and, if given, a file type.</summary>
+    ''' <summary>
+    ''' Answers Mono's file dialog with a file name and, if given, a file type. The dialog is to
+    ''' show an empty folder: Mono's file view can deadlock when the type changes while it reads
+    ''' the pictures of a folder.
+    ''' </summary>
     Protected Shared Sub ChooseFile(f As Form, fileName As String, Optional filterIndex As Integer = 0)
         ' Of its plain combo boxes, the file type comes first and the file name second.
         Dim boxes = f.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()
@@ -81,6 +89,10 @@ Public MustInherit Class MainFormTest
         boxes(1).Text = fileName
         f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
     End Sub
+
+    Protected Function EmptyFolder() As String
+        Return Directory.CreateDirectory(Path.Combine(Folder, Path.GetRandomFileName())).FullName
+    End Function
 
     Protected Function Layer(name As String) As MainForm.LAYER_OBJECT
         Return Main.LayerList.First(Function(l) l.LayerForm.GetLayerName = name)
