@@ -130,6 +130,7 @@ Public Class ColourTests
         Dim seen = Answer(DialogResult.OK, Sub() p.btnColorSetting.PerformClick(),
                           Sub(f)
                               Assert.IsNotType(Of ColorPickForm)(f)
+                              f.DialogResult = DialogResult.OK
                           End Sub)
         Assert.Single(seen)
         Assert.False(Main._CtrlON)
