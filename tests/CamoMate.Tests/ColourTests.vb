@@ -85,6 +85,14 @@ Public Class ColourTests
                         Run(d, "picHueSlider_MouseDown_MouseMove", d.picHueSlider, New MouseEventArgs(MouseButtons.Left, 1, 0, d.picHueSlider.Height \ 2, 0))
                         Assert.InRange(d.numHSV_H.Value, 179D, 181D)
                         Assert.Equal(0, Row(d, "背景").GetColor.R)
+                        ' With Ctrl held, a drag that moves both ways keeps to the longer axis.
+                        Run(d, "ColorPickForm_KeyDown", d, New KeyEventArgs(Keys.ControlKey))
+                        Run(d, "picPickerBox_MouseDown", d.picPickerBox, New MouseEventArgs(MouseButtons.Left, 1, d.picPickerBox.Width \ 2, d.picPickerBox.Height \ 10, 0))
+                        Assert.Equal(100, d.numHSV_V.Value)
+                        Assert.InRange(d.numHSV_S.Value, 49D, 51D)
+                        Run(d, "ColorPickForm_KeyUp", d, New KeyEventArgs(Keys.ControlKey))
+                        Run(d, "picPickerBox_MouseDown", d.picPickerBox, New MouseEventArgs(MouseButtons.Left, 1, d.picPickerBox.Width \ 2, d.picPickerBox.Height \ 10, 0))
+                        Assert.InRange(d.numHSV_V.Value, 89D, 91D)
                         d.btnCancel.PerformClick()
                     End Sub)
     End Sub
