@@ -1266,8 +1266,9 @@ Public Class MainForm
                 LayerInfo.LayerForm.Dock = DockStyle.Fill
                 AddHandler LayerInfo.LayerButton.Click, AddressOf LayerInfo.LayerForm.GetPropertyForm.DrawButton_Click
             End If
-            LayerTable.RowStyles.Add(New RowStyle(SizeType.Absolute, LayerInfo.LayerForm.Height + LayerInfo.LayerForm.Margin.Vertical))
-            LayerTable.Height += LayerInfo.LayerForm.Height + LayerInfo.LayerForm.Margin.Vertical
+            Dim RowHeight As Integer = LayerInfo.LayerForm.Height + LayerInfo.LayerForm.Margin.Vertical
+            LayerTable.RowStyles.Add(New RowStyle(SizeType.Absolute, RowHeight))
+            LayerTable.Height += RowHeight
             LayerTable.Controls.Add(LayerInfo.LayerForm, 0, LayerList.Count - 1 - ix)
             LayerTable.Controls.Add(LayerInfo.LayerButton, 1, LayerList.Count - 1 - ix)
         Next
