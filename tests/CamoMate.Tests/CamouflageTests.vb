@@ -23,7 +23,7 @@ Public Class CamouflageTests
         Assert.Equal(New Size(400, 300), b.Size)
         Dim sparse = Opaque(b)
         Assert.InRange(sparse, 1, 400 * 300 - 1)
-        Assert.Equal(Color.FromArgb(10, 120, 30).ToArgb, ColouredPixel(b).ToArgb)
+        Assert.Equal(Color.FromArgb(10, 120, 30).ToArgb, Pixels(b).FirstOrDefault(Function(c) c.A = 255).ToArgb)
 
         p.numFillRatio.Value = 70
         Main.btnDrawAll.PerformClick()
@@ -56,14 +56,5 @@ Public Class CamouflageTests
         Main.btnReset.PerformClick()
         Assert.Equal(100, Main.ExpRatio)
     End Sub
-
-    Private Shared Function ColouredPixel(b As Bitmap) As Color
-        For y As Integer = 0 To b.Height - 1
-            For x As Integer = 0 To b.Width - 1
-                If b.GetPixel(x, y).A = 255 Then Return b.GetPixel(x, y)
-            Next
-        Next
-        Return Color.Empty
-    End Function
 
 End Class

@@ -14,16 +14,10 @@ Public Class ExportTests
     End Function
 
     Private Shared Function Colours(file As String) As HashSet(Of Integer)
-        Dim seen As New HashSet(Of Integer)
         Using b As New Bitmap(file)
             Assert.Equal(New Size(300, 300), b.Size)
-            For y As Integer = 0 To b.Height - 1 Step 2
-                For x As Integer = 0 To b.Width - 1 Step 2
-                    seen.Add(b.GetPixel(x, y).ToArgb)
-                Next
-            Next
+            Return New HashSet(Of Integer)(Pixels(b, 2).Select(Function(c) c.ToArgb))
         End Using
-        Return seen
     End Function
 
     <Fact>

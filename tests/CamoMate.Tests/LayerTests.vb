@@ -98,12 +98,7 @@ Public Class LayerTests
     End Sub
 
     Private Shared Function HasBlack(b As Bitmap) As Boolean
-        For y As Integer = 0 To b.Height - 1 Step 3
-            For x As Integer = 0 To b.Width - 1 Step 3
-                If b.GetPixel(x, y).ToArgb = Color.Black.ToArgb Then Return True
-            Next
-        Next
-        Return False
+        Return Pixels(b, 3).Any(Function(c) c.ToArgb = Color.Black.ToArgb)
     End Function
 
 End Class

@@ -102,15 +102,18 @@ Public MustInherit Class MainFormTest
         Return String.Join(",", Main.LayerList.Select(Function(l) l.LayerForm.GetLayerName))
     End Function
 
-    ''' <summary>Counts the pixels of a bitmap that are not fully transparent.</summary>
-    Protected Shared Function Opaque(b As Bitmap) As Integer
-        Dim n As Integer = 0
-        For y As Integer = 0 To b.Height - 1
-            For x As Integer = 0 To b.Width - 1
-                If b.GetPixel(x, y).A > 0 Then n += 1
+    ''' <summary>The pixels of a bitmap, row by row, every step-th pixel of every step-th row.</summary>
+    Protected Shared Iterator Function Pixels(b As Bitmap, Optional stepSize As Integer = 1) As IEnumerable(Of Color)
+        For y As Integer = 0 To b.Height - 1 Step stepSize
+            For x As Integer = 0 To b.Width - 1 Step stepSize
+                Yield b.GetPixel(x, y)
             Next
         Next
-        Return n
+    End Function
+
+    ''' <summary>Counts the pixels of a bitmap that are not fully transparent.</summary>
+    Protected Shared Function Opaque(b As Bitmap) As Integer
+        Return Pixels(b).Count(Function(c) c.A > 0)
     End Function
 
 End Class

@@ -39,10 +39,8 @@ Public Class PatternTests
         Dim b = p.GetBitmap
         Dim sparse = Opaque(b)
         Assert.True(sparse > 0)
-        For y As Integer = 0 To b.Height - 1 Step 3
-            For x As Integer = 0 To b.Width - 1 Step 3
-                If b.GetPixel(x, y).A > 0 Then Assert.Equal(Color.FromArgb(0, 90, 0).ToArgb, b.GetPixel(x, y).ToArgb)
-            Next
+        For Each c In Pixels(b, 3).Where(Function(px) px.A > 0)
+            Assert.Equal(Color.FromArgb(0, 90, 0).ToArgb, c.ToArgb)
         Next
         row.numPtrnDensity.Value = 200
         Main.btnDrawAll.PerformClick()
