@@ -148,11 +148,6 @@ Public Class MainForm
         Me.numTakasa.Text = "800"
         Me.numExpansionRatio.Text = "100"
 
-        ' 前回描画時パラメータの初期化
-        LastDrawHaba = ImageHaba
-        LastDrawTakasa = ImageTakasa
-        LastDrawExpRatio = ExpRatio
-
         ' レイヤー操作ボタンの背景色保存領域を初期化
         LayerButtonColorSave = btnLayerAdd.BackColor
 
@@ -169,6 +164,17 @@ Public Class MainForm
             Close()
             Exit Sub
         End If
+
+        ' 画像サイズの下限・上限を設定
+        Me.numHaba.Minimum = MyConfig.MinSize
+        Me.numHaba.Maximum = MyConfig.MaxSize
+        Me.numTakasa.Minimum = MyConfig.MinSize
+        Me.numTakasa.Maximum = MyConfig.MaxSize
+
+        ' 前回描画時パラメータの初期化
+        LastDrawHaba = ImageHaba
+        LastDrawTakasa = ImageTakasa
+        LastDrawExpRatio = ExpRatio
 
         ' レイヤー一覧に背景レイヤーを追加
         Dim LayerInfo As LAYER_OBJECT
@@ -1364,9 +1370,9 @@ Public Class MainForm
         Me.lblZoomRatio.Visible = False
 
         ' 寸法パラメータを初期化
-        Me.numHaba.Text = "1000"
-        Me.numTakasa.Text = "800"
-        Me.numExpansionRatio.Text = "100"
+        Me.numHaba.Value = Math.Max(Me.numHaba.Minimum, Math.Min(1000, Me.numHaba.Maximum))
+        Me.numTakasa.Value = Math.Max(Me.numTakasa.Minimum, Math.Min(800, Me.numTakasa.Maximum))
+        Me.numExpansionRatio.Value = 100
 
         ' パラメータ変更イベントを呼び出してパラメータの変更を記録する
         Parameter_Changed(Me, Nothing)
@@ -1514,12 +1520,13 @@ Public Class MainForm
             workErrorCode = 3003
             PicInfoWork = CamoDataPrtSizeList.Item(0).InnerText.Split(","c)
             ' The size text is "width, height". A missing height throws with code 3004, and a
-            ' number that doesn't parse becomes 0.
+            ' number that doesn't parse becomes 0, which the box refuses like any size outside its
+            ' range (3003 or 3004).
             Integer.TryParse(PicInfoWork(0).Trim, ImageHaba)
-            Me.numHaba.Text = ImageHaba.ToString
+            Me.numHaba.Value = ImageHaba
             workErrorCode = 3004
             Integer.TryParse(PicInfoWork(1).Trim, ImageTakasa)
-            Me.numTakasa.Text = ImageTakasa.ToString
+            Me.numTakasa.Value = ImageTakasa
 
             workErrorCode = 3005
             CamoDataFileList = XmlDoc.SelectNodes("/camomate_data/picture/expansion_ratio")
@@ -1528,10 +1535,11 @@ Public Class MainForm
             End If
 
             workErrorCode = 3006
-            ' A value that doesn't parse leaves ExpMag at 0. "2.50" gives ExpRatio 250.
+            ' A value that doesn't parse leaves ExpMag at 0, which the box refuses. "2.50" gives
+            ' ExpRatio 250.
             Single.TryParse(CamoDataFileList.Item(0).InnerText, ExpMag)
             ExpRatio = CInt(ExpMag * 100)
-            Me.numExpansionRatio.Text = ExpRatio.ToString
+            Me.numExpansionRatio.Value = ExpRatio
 
             ' レイヤー関連の処理
             workErrorCode = 3007

@@ -114,8 +114,8 @@ Public Class PatternParm
         fltr &= "|アイコンファイル(*.ico)|*.ico"
         fltr &= "|すべての画像ファイル(*.すべての形式)|*.bmp;*.dib;*.jpg;*.jpeg;*.gif;*.tif;*.tiff;*.png;*.wmf;*.emf;*.ico"
         fltr &= "|すべてのファイル|*.*"
-        ' SetPattern stores the folder of the last loaded image here, so the next dialog starts in
-        ' that folder.
+        ' The folder of the last chosen image is stored here, so the next dialog starts in that
+        ' folder.
         openFileDialog.InitialDirectory = MyMainForm.MyConfig.PatternDirectory          'イメージファイルのある最終ディレクトリを設定（有れば）
         openFileDialog.Filter = fltr                                    'フィルタを設定
         ' FilterIndex is one-based, so 8 is the "all image files" entry; reordering or inserting
@@ -150,6 +150,9 @@ Public Class PatternParm
             '------------------------------------------------------------
             '読み込んだイメージファイルをセットする
             SetPattern(PatternImage, ImageFileName)
+
+            'パターン画像を選択したディレクトリを記録
+            MyMainForm.MyConfig.PatternDirectory = System.IO.Path.GetDirectoryName(ImageFileName)
             ' The flag is set only after a successful load; a cancelled dialog or failed read does
             ' not set it.
             MyMainForm.DataSaved = False            '未保存フラグをON
@@ -218,9 +221,6 @@ Public Class PatternParm
 
         'パターン画像が設定されたことをイベントで通知
         RaiseEvent ChangePatternImage(Me, MyPatternNo, PatternImage, ImageFileName)
-
-        'パターン画像を選択したディレクトリを記録
-        MyMainForm.MyConfig.PatternDirectory = System.IO.Path.GetDirectoryName(ImageFileName)
 
         'パターン画像のイメージファイル名（パスを含まない）を記録
         _ImageFileName = Path.GetFileName(ImageFileName)

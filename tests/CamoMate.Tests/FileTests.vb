@@ -19,11 +19,21 @@ Public Class FileTests
         Return b
     End Function
 
+    ''' <summary>Types a number into a box key by key and leaves it, as a user does.</summary>
+    Private Sub TypeInto(box As NumericUpDown, number As String)
+        box.Focus()
+        Dim edit = box.Controls.OfType(Of TextBox)().First()
+        For i = 1 To number.Length
+            edit.Text = number.Substring(0, i)
+        Next
+        Main.btnDrawAll.Focus()
+    End Sub
+
     <Fact>
     Public Sub SavedDrawing_OpensFromRecentFiles_WithEveryLayer()
-        Main.numHaba.Value = 500
-        Main.numTakasa.Value = 400
-        Main.numExpansionRatio.Value = 150
+        TypeInto(Main.numHaba, "500")
+        TypeInto(Main.numTakasa, "400")
+        TypeInto(Main.numExpansionRatio, "150")
         Layer("背景").LayerForm.LayerColor = Color.FromArgb(200, 190, 150)
         Dim normal = NewLayer(1)
         normal.numCamoSize.Value = 3
@@ -52,11 +62,14 @@ Public Class FileTests
         Assert.Single(Answer(DialogResult.No, Sub() Main.menuFile_New.PerformClick()))
         Assert.Equal("背景", LayerNames())
         Assert.Equal(1000, Main.ImageHaba)
+        TypeInto(Main.numHaba, "700")
 
+        Dim patternFolder = EmptyFolder()
+        Main.MyConfig.PatternDirectory = patternFolder
         Main.menuFile_FileHistory.ShowDropDown()
         Dim recent = Main.menuFile_FileHistory.DropDownItems(0)
         Assert.Equal("1 " & file, recent.Text)
-        recent.PerformClick()
+        Answer(DialogResult.No, AddressOf recent.PerformClick)
         Main.menuFile_FileHistory.HideDropDown()
 
         Assert.Equal("背景,レイヤー1,レイヤー2,レイヤー3", LayerNames())
@@ -64,6 +77,7 @@ Public Class FileTests
         Assert.Equal(500, Main.ImageHaba)
         Assert.Equal(400, Main.ImageTakasa)
         Assert.Equal(150, Main.ExpRatio)
+        Assert.Equal(patternFolder, Main.MyConfig.PatternDirectory)
         Assert.Equal(Color.FromArgb(200, 190, 150).ToArgb, Layer("背景").LayerForm.LayerColor.ToArgb)
         Dim n = Layer("レイヤー1").LayerForm.GetPropertyForm
         Assert.Equal(1, n.LayerType)

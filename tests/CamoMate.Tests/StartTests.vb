@@ -16,6 +16,21 @@ Public Class StartTests
         Assert.Same(Main.LayerList(0).LayerForm.GetPropertyForm, Main.PropertyFormPanel.Controls(0))
     End Sub
 
+    <Fact>
+    Public Sub ConfigSizeLimits_BoundTheSizeBoxes()
+        Dim config = File.ReadAllText("CamoMate.Config")
+        File.WriteAllText("CamoMate.Config", config.Replace("min=""300"" max=""2000""", "min=""400"" max=""800"""))
+        Answer(DialogResult.No, AddressOf Main.Close)
+        Start()
+        Assert.Throws(Of ArgumentOutOfRangeException)(Sub() Main.numHaba.Value = 300)
+        Assert.Throws(Of ArgumentOutOfRangeException)(Sub() Main.numTakasa.Value = 900)
+        Assert.Equal(800, Main.ImageHaba)
+        Main.numHaba.Value = 500
+        Answer(DialogResult.No, Sub() Main.menuFile_New.PerformClick())
+        Assert.Equal(800, Main.ImageHaba)
+        Assert.Equal(800, Main.ImageTakasa)
+    End Sub
+
 End Class
 
 ''' <summary>A config with a value that is not a number stops the start at its check.</summary>
