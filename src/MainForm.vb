@@ -1894,7 +1894,7 @@ Public Class MainForm
                 Dim g As System.Drawing.Graphics, b As Bitmap
                 g = System.Drawing.Graphics.FromImage(sb)
                 b = Me.LayerList(index).LayerForm.GetPropertyForm.GetBitmap
-                g.DrawImage(b, 0, 0, ImageHaba, ImageTakasa)
+                If b IsNot Nothing Then g.DrawImage(b, 0, 0, ImageHaba, ImageTakasa)
                 g.Dispose()
             End If
         Next
@@ -1995,7 +1995,7 @@ Public Class MainForm
                     Dim g2 As System.Drawing.Graphics, b As Bitmap
                     g2 = System.Drawing.Graphics.FromImage(sb)
                     b = Me.LayerList(ix).LayerForm.GetPropertyForm.GetBitmap
-                    g2.DrawImage(b, 0, 0, ImageHaba, ImageTakasa)
+                    If b IsNot Nothing Then g2.DrawImage(b, 0, 0, ImageHaba, ImageTakasa)
                     g2.Dispose()
                 End If
 

@@ -11,7 +11,7 @@ Public Class PatternParm
     Private MyMainForm As MainForm
     Private BackColorSave As System.Drawing.Color       '閉じるボタン用の保存しておくバックカラー
     Private MyPropertyForm As PropertyForm              'Property用の親フォーム
-    Private MyPatternNo As Integer                      '自分がPropertyフォームの何番目のパターン設定であるかを覚えておくための変数
+    Friend MyPatternNo As Integer                       '自分がPropertyフォームの何番目のパターン設定であるかを覚えておくための変数
     Private _ImageFileName As String = ""               'イメージファイル名
 
     '#################################################################################

@@ -132,6 +132,8 @@ Public Class PropertyForm
             numCamoSize.Maximum = MyMainForm.MyConfig.NormalParameters.Count '伪装サイズの最大値を設定
             barCellSize.Minimum = 1 '数字迷彩セルサイズの最小値を設定
             barCellSize.Maximum = MyMainForm.MyConfig.CellSize.Count '数字迷彩セルサイズの最大値を設定
+            numCellSize.Value = barCellSize.Value '数字迷彩セルサイズをトラックバーに合わせる
+            numCellSize.Maximum = MyMainForm.MyConfig.CellSize.Count '数字迷彩セルサイズの最大値を設定
             '新規レイヤーの背景色を現在の描画色よりも暗い色に設定
             For Each lObj As MainForm.LAYER_OBJECT In MyMainForm.LayerList
                 ' The first layer whose form BackColor matches the current drawing colour supplies
@@ -306,9 +308,10 @@ Public Class PropertyForm
         For Each delParm As PATTERN_PARAMETERS In PtrnParmList
             ' The row to delete is identified by its close button, which is the sender.
             If Not sender.Equals(delParm.btnClose) Then '対象のパターンをスキップ
-                TmpPtrnParmList.Add(delParm)
                 N += 1
                 delParm.PatternNo = N
+                delParm.ThisParm.MyPatternNo = N
+                TmpPtrnParmList.Add(delParm)
                 PropertyPanel3.Controls.Add(delParm.ThisParm, 0, N)
             End If
         Next

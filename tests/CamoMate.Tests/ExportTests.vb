@@ -44,6 +44,11 @@ Public Class ExportTests
         ' The visible layers: with the layer hidden, only the background.
         Run(Layer("レイヤー1").LayerForm, "picLayerVisible_Click", Nothing, EventArgs.Empty)
         Assert.Equal({Color.Red.ToArgb}, Colours(Export(Main.menuFile_SaveShowLayer, "shown.png", 1)))
+
+        ' A layer added after the draw has no picture yet and adds nothing.
+        Main.btnLayerAdd.PerformClick()
+        Assert.Equal({Color.Red.ToArgb}, Colours(Export(Main.menuFile_SaveShowLayer, "added.png", 1)))
+        Assert.Equal(2, Colours(Export(Main.menuFile_SaveImage, "addedAll.png", 1)).Count)
     End Sub
 
     <Fact>

@@ -64,6 +64,8 @@ Public Class PatternTests
         p.PtrnParmList(1).btnAddNextImage.PerformClick()
         Assert.Equal(3, p.PtrnParmList.Count)
         Dim rows = p.PtrnParmList.Select(Function(r) r.ThisParm).ToList()
+        rows(0).SetPattern(New Bitmap(12, 12), "first.png")
+        rows(2).SetPattern(New Bitmap(20, 10), "third.png")
         Assert.Equal(rows(0).Left, rows(2).Left)
         Assert.True(rows(0).Bottom <= rows(1).Top AndAlso rows(1).Bottom <= rows(2).Top)
         Assert.True(p.PropertyPanel3.Bottom >= rows(2).Bottom + p.PropertyPanel3.Top)
@@ -78,6 +80,9 @@ Public Class PatternTests
         Assert.Same(rows(2), p.PtrnParmList(1).ThisParm)
         Assert.True(rows(0).Bottom <= rows(2).Top)
         Assert.Equal(rows(0).Left, rows(2).Left)
+        ' Each row left still views its own image.
+        Assert.Equal({"パターン画像 - third.png (20 × 10)"}, Answer(DialogResult.Cancel, AddressOf rows(2).SubMenu_PatternView.PerformClick))
+        Assert.Equal({"パターン画像 - first.png (12 × 12)"}, Answer(DialogResult.Cancel, AddressOf rows(0).SubMenu_PatternView.PerformClick))
     End Sub
 
     <Fact>

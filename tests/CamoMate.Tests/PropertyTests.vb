@@ -67,6 +67,11 @@ Public Class PropertyTests
         a.barCellSize.Value = 6
         Run(a, "barCellSize_Scroll", a.barCellSize, EventArgs.Empty)
         Assert.Equal(4, b.barCellSize.Value)
+        Main.btnLayerAdd.PerformClick()
+        Dim c = Layer("レイヤー3").LayerForm.GetPropertyForm
+        c.cmbLayerType.SelectedValue = 2
+        Assert.Equal(CDec(c.barCellSize.Value), c.numCellSize.Value)
+        Assert.Throws(Of ArgumentOutOfRangeException)(Sub() c.numCellSize.Value = c.barCellSize.Maximum + 1)
 
         b.chkCellSize.Checked = True
         Assert.True(a.chkCellSize.Checked)
