@@ -892,7 +892,12 @@ Public Class ColorPickForm
     ''' </summary>
     Private Sub ColorPickForm_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Dim ClipBoardIObj As IDataObject
-        ClipBoardIObj = Clipboard.GetDataObject()
+        Try
+            ClipBoardIObj = Clipboard.GetDataObject()
+        Catch ex As Exception When Type.GetType("Mono.Runtime") IsNot Nothing
+            ' Mono reads every clipboard format as text and fails on another program's image.
+            ClipBoardIObj = Nothing
+        End Try
         btnClipboardPaste.Enabled = False
         btnClipboardPaste.Image = My.Resources.ClipBoardPasteGray
         'クリップボードにイメージがあればPictureBoxに表示する
@@ -991,7 +996,12 @@ Public Class ColorPickForm
     Private Sub btnClipboardPaste_Click(sender As Object, e As EventArgs) Handles btnClipboardPaste.Click
         Dim ClipBoardIObj As IDataObject
         Dim ClipBoardBM As Bitmap
-        ClipBoardIObj = Clipboard.GetDataObject()
+        Try
+            ClipBoardIObj = Clipboard.GetDataObject()
+        Catch ex As Exception When Type.GetType("Mono.Runtime") IsNot Nothing
+            ' Mono reads every clipboard format as text and fails on another program's image.
+            ClipBoardIObj = Nothing
+        End Try
         ' The button is disabled first and enabled again only if a bitmap was read.
         btnClipboardPaste.Enabled = False
 

@@ -2895,7 +2895,12 @@ Public Class MainForm
     ' Webサイトへの移動
     '
     Private Sub menuHelp_HelpWebSite_Click(sender As Object, e As EventArgs) Handles menuHelp_HelpWebSite.Click
-        Process.Start("http://software.example/camomate/")
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            ' Mono hands no address to an opener; xdg-open gives it to the desktop's browser.
+            Process.Start("xdg-open", "http://software.example/camomate/")
+        Else
+            Process.Start("http://software.example/camomate/")
+        End If
     End Sub
 
     '

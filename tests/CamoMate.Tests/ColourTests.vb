@@ -146,6 +146,28 @@ Public Class ColourTests
     End Sub
 
     <Fact>
+    Public Sub ClipboardImageFromAnotherProgram_DisablesTheButton()
+        Dim file = Path.Combine(Folder, "clip.png")
+        Using b As New Bitmap(30, 20)
+            b.Save(file)
+        End Using
+        Using xclip = Process.Start("xclip", "-quiet -selection clipboard -t image/png -i " & file)
+            Threading.Thread.Sleep(300)
+            Try
+                OpenColours("背景", DialogResult.None,
+                            Sub(d)
+                                d.tabColorPicker.SelectedTab = d.tabScreenShot
+                                d.btnClipboardPaste.PerformClick()
+                                Assert.False(d.btnClipboardPaste.Enabled)
+                                d.btnCancel.PerformClick()
+                            End Sub)
+            Finally
+                xclip.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Eyedropper_GivesTheLayerThePixelUnderIt()
         Main.btnLayerAdd.PerformClick()
         Dim picked As Color
