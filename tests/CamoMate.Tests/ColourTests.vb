@@ -151,7 +151,8 @@ Public Class ColourTests
         Using b As New Bitmap(30, 20)
             b.Save(file)
         End Using
-        Using xclip = Process.Start("xclip", "-quiet -selection clipboard -t image/png -i " & file)
+        Dim serve As New ProcessStartInfo("xclip", "-quiet -selection clipboard -t image/png -i " & file) With {.UseShellExecute = False, .RedirectStandardError = True}
+        Using xclip = Process.Start(serve)
             Threading.Thread.Sleep(300)
             Try
                 OpenColours("背景", DialogResult.None,
