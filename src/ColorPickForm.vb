@@ -887,17 +887,24 @@ Public Class ColorPickForm
     End Sub
 
     ''' <summary>
+    ''' The clipboard's data object, or Nothing when Mono fails to read it: Mono reads every
+    ''' clipboard format as text and fails on another program's image.
+    ''' </summary>
+    Private Function ReadClipboard() As IDataObject
+        Try
+            Return Clipboard.GetDataObject()
+        Catch ex As Exception When Type.GetType("Mono.Runtime") IsNot Nothing
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
     ''' Checked on every activation, so an image copied in another program enables the paste button
     ''' on return.
     ''' </summary>
     Private Sub ColorPickForm_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Dim ClipBoardIObj As IDataObject
-        Try
-            ClipBoardIObj = Clipboard.GetDataObject()
-        Catch ex As Exception When Type.GetType("Mono.Runtime") IsNot Nothing
-            ' Mono reads every clipboard format as text and fails on another program's image.
-            ClipBoardIObj = Nothing
-        End Try
+        ClipBoardIObj = ReadClipboard()
         btnClipboardPaste.Enabled = False
         btnClipboardPaste.Image = My.Resources.ClipBoardPasteGray
         'クリップボードにイメージがあればPictureBoxに表示する
@@ -996,12 +1003,7 @@ Public Class ColorPickForm
     Private Sub btnClipboardPaste_Click(sender As Object, e As EventArgs) Handles btnClipboardPaste.Click
         Dim ClipBoardIObj As IDataObject
         Dim ClipBoardBM As Bitmap
-        Try
-            ClipBoardIObj = Clipboard.GetDataObject()
-        Catch ex As Exception When Type.GetType("Mono.Runtime") IsNot Nothing
-            ' Mono reads every clipboard format as text and fails on another program's image.
-            ClipBoardIObj = Nothing
-        End Try
+        ClipBoardIObj = ReadClipboard()
         ' The button is disabled first and enabled again only if a bitmap was read.
         btnClipboardPaste.Enabled = False
 
