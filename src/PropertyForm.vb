@@ -1209,7 +1209,7 @@ Public Class PropertyForm
         For Y = 0 - IntevalPointY To ImageTakasa Step IntevalPointY
             For X = 0 - IntevalPointX To ImageHaba Step IntevalPointX
                 If PtrnTmpCount = 1 Then
-                    ImgIdx = 0 '有効なパターン1つのみの場合スキップ
+                    ImgIdx = PtrnParmList.FindIndex(Function(p) p.PatternImage IsNot Nothing) '有効なパターン1つのみの場合はその行(確率処理をスキップ)
                 Else '複数ある場合は密度に応じて確率処理
                     ' Weighted pick over the valid images by density. With densities 30 and 70, a
                     ' draw below 30 picks the first image and 30 or more picks the second.

@@ -48,6 +48,15 @@ Public Class PatternTests
     End Sub
 
     <Fact>
+    Public Sub OnlyImage_InALaterRow_IsDrawn()
+        Dim p = PatternLayer()
+        p.PtrnParmList(0).btnAddNextImage.PerformClick()
+        p.PtrnParmList(1).ThisParm.SetPattern(New Bitmap(BlotFile()), "blot.png")
+        Main.btnDrawAll.PerformClick()
+        Assert.True(Opaque(p.GetBitmap) > 0)
+    End Sub
+
+    <Fact>
     Public Sub FileThatIsNotAnImage_IsRefused()
         Dim p = PatternLayer()
         Dim file = Path.Combine(Folder, "note.png")
