@@ -5,10 +5,11 @@ Public Class XorShift128plus
     Public Sub New()
         Dim oProcess As System.Diagnostics.Process = System.Diagnostics.Process.GetCurrentProcess()
         Dim r As New System.Random
-        state0 = CULng(Uint64Max / r.Next(1, 777777))
+        ' The divisors start at 2: MaxValue / 1 as a Double rounds up to 2^64, beyond ULong.
+        state0 = CULng(Uint64Max / r.Next(2, 777777))
         ' Adds the process CPU time in microseconds, so the second state also depends on how long
         ' the process has run.
-        state1 = CULng(Uint64Max / r.Next(1, 333333) + oProcess.TotalProcessorTime.TotalMilliseconds * 1000)
+        state1 = CULng(Uint64Max / r.Next(2, 333333) + oProcess.TotalProcessorTime.TotalMilliseconds * 1000)
     End Sub
 
     Public Sub New(ByVal SEED0 As ULong, ByVal SEED1 As ULong)
@@ -100,6 +101,7 @@ Public Class ZipPicture
         Dim strm As IO.Stream = Asm.GetManifestResourceStream("CamoMate.temp.zip")
         Dim b As New IO.BinaryReader(strm)
         Dim data As Byte() = b.ReadBytes(CInt(strm.Length))
+        b.Close()
 
         '書き込む Zip ファイルの名前を決める
         ZipPath = IO.Path.GetTempFileName
@@ -121,8 +123,9 @@ Public Class ZipPicture
             entryStrm.Write(Image, 0, Image.Length)
             entryStrm.Close()
             entryStrm.Dispose()
-            ZipArchive = archive
         End Using
+        ' The archive above is closed by its Using, so GetEntry reads a copy of the file as it is now.
+        ZipArchive = New System.IO.Compression.ZipArchive(New IO.MemoryStream(IO.File.ReadAllBytes(ZipPath)), IO.Compression.ZipArchiveMode.Read)
         EntryCount += 1
     End Sub
 
@@ -161,6 +164,7 @@ Public Class ZipPicture
                     readCount = strm.Read(data, total, CInt(entry.Length) - total)
                     total += readCount
                 Loop While readCount > 0 AndAlso total < CInt(entry.Length)
+                strm.Dispose()
                 Return data
             End If
         Next

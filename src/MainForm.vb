@@ -575,11 +575,12 @@ Public Class MainForm
                 ' データディレクトリ作業領域に複写
                 MyConfig.DataDirectory = MyConfig.iniDataDirectory
                 ' "*" or a directory that no longer exists falls back to the current directory.
-                ' The ini value is kept as read, so the exit handler can tell whether the working
-                ' directory changed.
+                ' The ini value then takes that directory too, so the exit handler, which writes
+                ' only a working directory that changed, keeps the setting as read.
                 If MyConfig.DataDirectory = "*" OrElse _
                     IO.Directory.Exists(MyConfig.DataDirectory) = False Then
                     MyConfig.DataDirectory = CurDir
+                    MyConfig.iniDataDirectory = CurDir
                 End If
 
                 ' ***画像素材ファイル
@@ -598,6 +599,7 @@ Public Class MainForm
                 If MyConfig.PictureDirectory = "*" OrElse _
                     IO.Directory.Exists(MyConfig.PictureDirectory) = False Then
                     MyConfig.PictureDirectory = CurDir
+                    MyConfig.iniPictureDirectory = CurDir
                 End If
 
                 ' ***パターンファイルファイル
@@ -616,6 +618,7 @@ Public Class MainForm
                 If MyConfig.PatternDirectory = "*" OrElse _
                     IO.Directory.Exists(MyConfig.PatternDirectory) = False Then
                     MyConfig.PatternDirectory = CurDir
+                    MyConfig.iniPatternDirectory = CurDir
                 End If
 
                 ' ***履歴ファイル履歴最大件数
@@ -712,7 +715,7 @@ Public Class MainForm
 
         Dim SaveConfig As Boolean = False
 
-        ' The directories are written back only when a working value differs from what was read at
+        ' The directories are written back only when a working value differs from its value at
         ' startup.
         If MyConfig.iniDataDirectory = MyConfig.DataDirectory AndAlso _
            MyConfig.iniPictureDirectory = MyConfig.PictureDirectory AndAlso _
@@ -856,6 +859,8 @@ Public Class MainForm
         Me.picCamouflage.Width = ImageHaba
         Me.picCamouflage.Height = ImageTakasa
         Me.picCamouflage.Image = Nothing
+        If CamoBitmap IsNot Nothing Then CamoBitmap.Dispose()
+        If ZoomCamoBitmap IsNot Nothing Then ZoomCamoBitmap.Dispose()
 
         CamoBitmap = New Bitmap(ImageHaba, ImageTakasa)
         Dim g As System.Drawing.Graphics, b As Bitmap
@@ -877,6 +882,7 @@ Public Class MainForm
                     '
                     ' 一番下のレイヤー
                     '
+                    CamoBitmap.Dispose()
                     CamoBitmap = CType(LayerInfo.LayerForm.GetPropertyForm.GetBitmap.Clone, Bitmap)
 
                 Else
@@ -1077,6 +1083,12 @@ Public Class MainForm
 
         ' コピーレイヤー名の決定
         Dim LayerNameCopy As String = LayerList(cIX).LayerForm.GetLayerName & "のコピー"
+        ' A second copy of the same layer gets a suffix, as a new layer does: "のコピー_1".
+        Dim ixx As Integer = 0
+        While LayerList.Exists(Function(l) l.LayerForm.GetLayerName = LayerNameCopy)
+            ixx += 1
+            LayerNameCopy = String.Format("{0}のコピー_{1:0}", LayerList(cIX).LayerForm.GetLayerName, ixx)
+        End While
 
         ' 最後に追加したレイヤーの序数を繰り上げる
         LastLayerNo += 1
@@ -1493,6 +1505,10 @@ Public Class MainForm
         Dim ix As Integer
 
         Dim workErrorCode As Integer
+        ' The drawing as it was, given back when the file is refused
+        Dim OldLayerList As List(Of LAYER_OBJECT) = Nothing
+        Dim OldSize() As Decimal = {Me.numHaba.Value, Me.numTakasa.Value, Me.numExpansionRatio.Value}
+        Dim ImgInfo As ZipPicture = Nothing
 
         ' ファイルの有無の確認
 
@@ -1563,7 +1579,6 @@ Public Class MainForm
             End If
 
             ' 画像情報取得
-            Dim ImgInfo As ZipPicture = Nothing
             workErrorCode = 3009
             ImageList = XmlDoc.SelectSingleNode("/camomate_data/image")
             If ImageList IsNot Nothing Then
@@ -1574,9 +1589,10 @@ Public Class MainForm
                 ImgInfo.Base64ToZip(ImageData)
             End If
 
-            ' The old layers are dropped only once the file has passed its checks, so a file
-            ' that is refused leaves the drawing as it was.
+            ' The old layers are dropped only once the file has passed its checks. They are kept
+            ' aside, so a file refused while its layers are read also leaves the drawing as it was.
             ' レイヤー一覧の初期化
+            OldLayerList = New List(Of LAYER_OBJECT)(Me.LayerList)
             For ix = 0 To Me.LayerList.Count - 1
                 Me.LayerList.Item(ix) = Nothing
             Next
@@ -1796,6 +1812,16 @@ Public Class MainForm
         Catch
             MessageBox.Show(String.Format("データファイルのオープンが失敗しました。(RC={0:0000})", workErrorCode), "オープンエラー", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If ImgInfo IsNot Nothing Then
+                ImgInfo.Dispose()
+            End If
+            Me.numHaba.Value = OldSize(0)
+            Me.numTakasa.Value = OldSize(1)
+            Me.numExpansionRatio.Value = OldSize(2)
+            If OldLayerList IsNot Nothing Then
+                Me.LayerList = OldLayerList
+                SetLayerPanel(GetCurrentLayerNo())
+            End If
             Me.Cursor = Cursors.Default
         End Try
 
@@ -1889,6 +1915,7 @@ Public Class MainForm
                 '
                 ' 一番下のレイヤー
                 '
+                sb.Dispose()
                 sb = CType(Me.LayerList(0).LayerForm.GetPropertyForm.GetBitmap.Clone, Bitmap)
             Else
                 Dim g As System.Drawing.Graphics, b As Bitmap
@@ -1906,6 +1933,7 @@ Public Class MainForm
 
             ' 画像の保存処理
             SaveImageProc(sb, MyConfig.DataName)
+            sb.Dispose()
 
         Else
             ' 画像コピーの場合
@@ -1935,6 +1963,7 @@ Public Class MainForm
                     '
                     ' 一番下のレイヤー
                     '
+                    sb.Dispose()
                     sb = CType(Me.LayerList(0).LayerForm.GetPropertyForm.GetBitmap.Clone, Bitmap)
                 Else
                     Dim g As System.Drawing.Graphics, b As Bitmap
@@ -1956,6 +1985,7 @@ Public Class MainForm
 
             ' 画像の保存処理
             SaveImageProc(sb, CurrentLayerName)
+            sb.Dispose()
 
         Else
             ' 画像コピーの場合
@@ -1990,6 +2020,7 @@ Public Class MainForm
                     '
                     ' 一番下のレイヤー
                     '
+                    sb.Dispose()
                     sb = CType(Me.LayerList(0).LayerForm.GetPropertyForm.GetBitmap.Clone, Bitmap)
                 Else
                     Dim g2 As System.Drawing.Graphics, b As Bitmap
@@ -2007,6 +2038,7 @@ Public Class MainForm
 
             ' 画像の保存処理
             SaveImageProc(sb, CurrentLayerName)
+            sb.Dispose()
 
         Else
             ' 画像コピーの場合
@@ -2456,6 +2488,7 @@ Public Class MainForm
                             ex.Message, _
                             "保存エラー", MessageBoxButtons.OK, _
                             MessageBoxIcon.Error)
+            ZipPicture.Dispose()
             Return 8
         End Try
 

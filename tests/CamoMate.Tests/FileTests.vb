@@ -102,6 +102,13 @@ Public Class FileTests
         Assert.Equal(New Size(500, 400), Main.CamoBitmap.Size)
         Assert.True(Opaque(p.GetBitmap) > 0)
         Assert.True(Main.DataSaved)
+
+        ' An image just added to an archive can be read back from it.
+        Dim zip As New ZipPicture
+        zip.CreateNewZip()
+        zip.AddEntry({1, 2, 3}, "IMG00001")
+        Assert.Equal(New Byte() {1, 2, 3}, zip.GetEntry("IMG00001"))
+        zip.Dispose()
     End Sub
 
     <Fact>
@@ -117,6 +124,12 @@ Public Class FileTests
         seen = Answer(DialogResult.OK, Sub() rc = Run(Main, "OpenFile_Proc", file))
         Assert.Equal(3008, rc)
         Assert.Equal("背景,レイヤー1", LayerNames())
+        ' Refused while its layers are read (the background has no colour): the drawing stays too.
+        IO.File.WriteAllText(file, "<camomate_data><picture><size>300, 300</size><expansion_ratio>1.00</expansion_ratio></picture><layers><layer level=""0"" type=""background""><name>背景</name></layer></layers></camomate_data>")
+        Answer(DialogResult.OK, Sub() rc = Run(Main, "OpenFile_Proc", file))
+        Assert.Equal(3011, rc)
+        Assert.Equal("背景,レイヤー1", LayerNames())
+        Assert.Equal(1000, Main.ImageHaba)
         Main.btnLayerAdd.PerformClick()
         Assert.Equal("背景,レイヤー1,レイヤー2", LayerNames())
     End Sub

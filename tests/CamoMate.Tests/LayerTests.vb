@@ -54,6 +54,15 @@ Public Class LayerTests
         Assert.False(Main.menuLayer_DeleteLayer.Enabled)
         Assert.True(Main.menuLayer_AddLayer.Enabled)
         Main.menuLayer.HideDropDown()
+
+        ' The same layer copied twice gives two names, and a layer can still be added after.
+        Dim first = Layer("レイヤー1").LayerForm
+        Run(first, "LayerForm_Click", first, EventArgs.Empty)
+        Main.btnLayerCopy.PerformClick()
+        Run(first, "LayerForm_Click", first, EventArgs.Empty)
+        Main.btnLayerCopy.PerformClick()
+        Main.btnLayerAdd.PerformClick()
+        Assert.Equal("背景,レイヤー3,レイヤー1,レイヤー1のコピー_1,レイヤー7,レイヤー1のコピー,レイヤー2", LayerNames())
     End Sub
 
     <Fact>
