@@ -210,7 +210,7 @@ Public Class PatternParm
         Dim DestRec As Rectangle = New Rectangle(PictX, PictY, PictW, PictH)
         ' The new bitmap starts transparent, so the margins left by the letterboxing show the
         ' PictureBox back colour.
-        grf.DrawImage(PatternImage, DestRec, SrcRec, GraphicsUnit.Pixel)
+        grf.DrawImage(PatternImage, DestRec, SrcRec.X, SrcRec.Y, SrcRec.Width, SrcRec.Height, GraphicsUnit.Pixel, ia)
 
         '縮小した画像データを設定
         ImgThumbnail.Image = SmallImage

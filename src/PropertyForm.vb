@@ -676,6 +676,8 @@ Public Class PropertyForm
                 g2.PixelOffsetMode = PixelOffsetMode.HighQuality
                 g2.InterpolationMode = InterpolationMode.HighQualityBicubic
                 g2.DrawImage(ExpMaskedBMP, 0, 0, ImageHaba + 10, ImageTakasa + 10) '余白を確保するため少し転写
+                g2.Dispose()
+                MaskedBMP.Dispose()
                 MaskedBMP = New Bitmap(ImageHaba, ImageTakasa)
                 g2 = Graphics.FromImage(MaskedBMP)
                 Dim RectSrc As New Rectangle(5, 5, ImageHaba, ImageTakasa) '中央を切り取り
@@ -703,7 +705,9 @@ Public Class PropertyForm
                 ' barCellSize runs from 1 to CellSize.Count, so Value - 1 is always a valid index
                 ' here.
                 CellSize = MyMainForm.MyConfig.CellSize(barCellSize.Value - 1)
+                Dim MaskMap As Bitmap = DrawMap
                 DrawMap = DrawDigital(DrawMap, CellSize)
+                MaskMap.Dispose()
             End If
         End If
         LayerBitmap = New Bitmap(ImageHaba, ImageTakasa)
@@ -784,7 +788,8 @@ Public Class PropertyForm
         map.UnlockBits(bmd)
         ' Crops the whole-cell canvas back to the source size so the layer keeps the image
         ' dimensions.
-        Return bmp.Clone(New Rectangle(0, 0, map.Width, map.Height), bmp.PixelFormat)
+        DrawDigital = bmp.Clone(New Rectangle(0, 0, map.Width, map.Height), bmp.PixelFormat)
+        bmp.Dispose()
     End Function
 
     '
@@ -899,7 +904,7 @@ Public Class PropertyForm
                 If (.Y < FieldsY - 1) Then
                     NewNeighbour = Domains(.X, .Y + 1)
                     Victim.Neighbours.Add(NewNeighbour.Owner)
-                    Victim.HomeLand.DomainUp = NewNeighbour
+                    Victim.HomeLand.DomainDown = NewNeighbour
                 Else
                     Victim.HomeLand.DomainDown.Owner = Victim
                 End If
@@ -907,7 +912,7 @@ Public Class PropertyForm
                 If (.X > 0) Then
                     NewNeighbour = Domains(.X - 1, .Y)
                     Victim.Neighbours.Add(NewNeighbour.Owner)
-                    Victim.HomeLand.DomainUp = NewNeighbour
+                    Victim.HomeLand.DomainLeft = NewNeighbour
                 Else
                     Victim.HomeLand.DomainLeft.Owner = Victim
                 End If
@@ -915,7 +920,7 @@ Public Class PropertyForm
                 If (.X < FieldsX - 1) Then
                     NewNeighbour = Domains(.X + 1, .Y)
                     Victim.Neighbours.Add(NewNeighbour.Owner)
-                    Victim.HomeLand.DomainUp = NewNeighbour
+                    Victim.HomeLand.DomainRight = NewNeighbour
                 Else
                     Victim.HomeLand.DomainRight.Owner = Victim
                 End If
@@ -928,8 +933,8 @@ Public Class PropertyForm
     ' 説明　 : ランダムに選ばれた領土に隣接する領土を新たにランダムで選び、侵略処理を行う
     '
     Private Sub AttackNeighbour()
-        Dim Aggressor As Country = Continent(RNG.Next(0, Continent.Count - 1))
-        Dim Victim As Country = Aggressor.Neighbours(RNG.Next(0, Aggressor.Neighbours.Count - 1))
+        Dim Aggressor As Country = Continent(RNG.Next(0, Continent.Count))
+        Dim Victim As Country = Aggressor.Neighbours(RNG.Next(0, Aggressor.Neighbours.Count))
         Dim Winner As Country = DecideBattle(Aggressor, Victim)
         If (Winner Is Aggressor) Then
             AssimilateLoser(Aggressor, Victim)
@@ -1083,6 +1088,7 @@ Public Class PropertyForm
             g.PixelOffsetMode = PixelOffsetMode.Half
             g.DrawImage(bmpTemp, 0, 0, bmp.Width, bmp.Height)
         End Using
+        bmpTemp.Dispose()
 
         Return map
     End Function
@@ -1171,16 +1177,20 @@ Public Class PropertyForm
             End If
 
             'Second: 右上(反転)
+            PasteG.Dispose()
             PasteG = Graphics.FromImage(ImageData.PasteImgTR)
             ' A negative width or height mirrors the drawing. TR is mirrored left-right, BL
             ' top-bottom, and BR is BL mirrored left-right, so it is flipped both ways.
             PasteG.DrawImage(ImageData.PasteImgTL, PtrnZoomHaba, 0, -PtrnZoomHaba, PtrnZoomTakasa) '半透過処理後色済み
             'Third: 左下(反転)
+            PasteG.Dispose()
             PasteG = Graphics.FromImage(ImageData.PasteImgBL)
             PasteG.DrawImage(ImageData.PasteImgTL, 0, PtrnZoomTakasa, PtrnZoomHaba, -PtrnZoomTakasa) '半透過処理後色済み
             'Fourth: 右下(反転)
+            PasteG.Dispose()
             PasteG = Graphics.FromImage(ImageData.PasteImgBR)
             PasteG.DrawImage(ImageData.PasteImgBL, PtrnZoomHaba, 0, -PtrnZoomHaba, PtrnZoomTakasa) '半透過処理後色済み
+            PasteG.Dispose()
             '密度合計
             PtrnDensityTotal += CInt(ptrnparm.numPtrnDensity.Value)
             'データを足す
@@ -1269,6 +1279,8 @@ Public Class PropertyForm
                     ' Each pattern is placed at a random offset within its grid step.
                     DstRect = New Rectangle(X + RNG.Next(0, IntevalPointX), Y + RNG.Next(0, IntevalPointY), RotateSize, RotateSize)
                     g.DrawImage(BufBitmap, DstRect, SrcRect, GraphicsUnit.Pixel)
+                    PasteG.Dispose()
+                    BufBitmap.Dispose()
                 Else
                     SrcRect = New Rectangle(0, 0, BufBitmap.Width, BufBitmap.Height)
                     DstRect = New Rectangle(X + RNG.Next(0, IntevalPointX), Y + RNG.Next(0, IntevalPointY), BufBitmap.Width, BufBitmap.Height)
@@ -1278,6 +1290,13 @@ Public Class PropertyForm
         Next
         BufBitmap.Dispose()
         g.Dispose()
+        For Each ImageData In ImageDataList
+            If ImageData.PasteImgTL Is Nothing Then Continue For
+            ImageData.PasteImgTL.Dispose()
+            ImageData.PasteImgTR.Dispose()
+            ImageData.PasteImgBL.Dispose()
+            ImageData.PasteImgBR.Dispose()
+        Next
 
         Return LayerBitmap
     End Function

@@ -45,6 +45,14 @@ Public Class PatternTests
         row.numPtrnDensity.Value = 200
         Main.btnDrawAll.PerformClick()
         Assert.True(Opaque(p.GetBitmap) > sparse)
+
+        ' The thumbnail shows an image in grey.
+        Dim red As New Bitmap(8, 8)
+        Using g = Graphics.FromImage(red)
+            g.Clear(Color.Red)
+        End Using
+        row.ThisParm.SetPattern(red, "red.png")
+        Assert.All(Pixels(CType(row.ImgThumbnail.Image, Bitmap), 8), Sub(c) Assert.True(c.R = c.G AndAlso c.G = c.B, c.ToString))
     End Sub
 
     <Fact>
