@@ -57,6 +57,10 @@ Public Class ColorPickForm
     End Function
 
     <System.Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function ReleaseDC(ByVal hwnd As IntPtr, ByVal hdc As IntPtr) As Integer
+    End Function
+
+    <System.Runtime.InteropServices.DllImport("user32.dll")>
     Private Shared Function GetWindowRect(ByVal hwnd As IntPtr, ByRef lpRect As RECT) As Integer
     End Function
 
@@ -125,7 +129,9 @@ Public Class ColorPickForm
             Dim PenHue As New Pen(SliderColorMap(SliderColorMap.Count / HueSliderImage.Height * i), 1)
             Dim p As Integer = picHueSlider.Height - i - 1
             gr.DrawLine(PenHue, 0, p, HueSliderImage.Width, p)
+            PenHue.Dispose()
         Next
+        gr.Dispose()
         picHueSlider.Image = HueSliderImage
 
         ColorCalc.RGB.R = _InitialColor.R
@@ -465,6 +471,8 @@ Public Class ColorPickForm
         numHSV_V.Value = CInt(Math.Round(ColorCalc.HSV.V * 100))
         If bkNum <> numHSV_H.Value Then
             PickerBox_ColorSetting()
+        Else
+            DrawPickerPointer()
         End If
         AddHandler numHSV_H.ValueChanged, AddressOf numHSV_H_ValueChanged
         AddHandler numHSV_S.ValueChanged, AddressOf numHSV_S_ValueChanged
@@ -494,6 +502,8 @@ Public Class ColorPickForm
         numHSV_H.Value = CInt(Math.Round(ColorCalc.HSV.H))
         If bkNum <> numHSV_H.Value Then
             PickerBox_ColorSetting()
+        Else
+            DrawPickerPointer()
         End If
         AddHandler numHSV_H.ValueChanged, AddressOf numHSV_H_ValueChanged
         AddHandler numHSV_S.ValueChanged, AddressOf numHSV_S_ValueChanged
@@ -523,6 +533,8 @@ Public Class ColorPickForm
         numHSV_H.Value = CInt(Math.Round(ColorCalc.HSV.H))
         If bkNum <> numHSV_H.Value Then
             PickerBox_ColorSetting()
+        Else
+            DrawPickerPointer()
         End If
         AddHandler numHSV_H.ValueChanged, AddressOf numHSV_H_ValueChanged
         AddHandler numHSV_S.ValueChanged, AddressOf numHSV_S_ValueChanged
@@ -971,6 +983,7 @@ Public Class ColorPickForm
         Dim bmp As New Bitmap(w.right - w.left, w.bottom - w.top)
         Dim g As Graphics = Graphics.FromImage(bmp2)
         g.CopyFromScreen(New Point(0, 0), New Point(0, 0), bmp2.Size)
+        g.Dispose()
         g = Graphics.FromImage(bmp)
         ' The window is cropped out of a capture of the primary screen. Parts of the window
         ' outside that screen are not in bmp2 and come out empty.
@@ -978,6 +991,8 @@ Public Class ColorPickForm
         Dim dRect As Rectangle = New Rectangle(0, 0, sRect.Width, sRect.Height)
         g.DrawImage(bmp2, dRect, sRect, GraphicsUnit.Pixel)
         g.Dispose()
+        bmp2.Dispose()
+        ReleaseDC(hwnd, hdc)
 
         '再度表示
         _MyMainForm.WindowState = FormWindowState.Normal
@@ -1063,10 +1078,6 @@ Public Class ColorPickForm
         Dim strPOS As Integer = txtHexRGB.SelectionStart
         txtHexRGB.Text = txtHexRGB.Text.ToUpper()
         txtHexRGB.SelectionStart = strPOS
-        If txtHexRGB.Text.Length > 6 Then
-            'HEXデータは最大6桁
-            txtHexRGB.Text = txtHexRGB.Text.Substring(0, 6)
-        End If
 
         Dim HexStr As String = ""
         Dim s As Char
@@ -1081,6 +1092,11 @@ Public Class ColorPickForm
                 HexStr = HexStr & s.ToString
             End If
         Next
+        ' Cut after the filter, so a pasted "#1A2B3C" keeps its six digits.
+        If HexStr.Length > 6 Then
+            'HEXデータは最大6桁
+            HexStr = HexStr.Substring(0, 6)
+        End If
         txtHexRGB.Text = HexStr
         If HexStr.Length = 6 Then
             '6桁になったら値を更新

@@ -45,6 +45,12 @@ void *GetWindowDC(void *hwnd)
     return hwnd;
 }
 
+/* Nothing was acquired for the handle, so there is nothing to give back. */
+int ReleaseDC(void *hwnd, void *hdc)
+{
+    return 1;
+}
+
 /* The window's frame in screen coordinates, borders included. */
 int GetWindowRect(void *hwnd, RECT *r)
 {

@@ -66,8 +66,11 @@ Public Class ColourTests
                         ' Five digits change nothing; letters past F are dropped.
                         d.txtHexRGB.Text = "00ff0"
                         Assert.Equal(255, d.numRGB_R.Value)
-                        d.txtHexRGB.Text = "0g0ff00"
-                        Assert.Equal("00FF0", d.txtHexRGB.Text)
+                        ' A pasted "#" and letters past F are dropped before the cut to six digits.
+                        d.txtHexRGB.Text = "#0g0FF00"
+                        Assert.Equal("00FF00", d.txtHexRGB.Text)
+                        Assert.Equal(0, d.numRGB_R.Value)
+                        d.txtHexRGB.Text = "ff0000"
                         d.numRGB_B.Value = 255
                         Assert.Equal("FF00FF", d.txtHexRGB.Text)
                         Assert.Equal(300, d.numHSV_H.Value)
