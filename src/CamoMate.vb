@@ -124,8 +124,8 @@ Public Class ZipPicture
             entryStrm.Close()
             entryStrm.Dispose()
         End Using
-        ' The archive above is closed by its Using, so GetEntry reads a copy of the file as it is now.
-        ZipArchive = New System.IO.Compression.ZipArchive(New IO.MemoryStream(IO.File.ReadAllBytes(ZipPath)), IO.Compression.ZipArchiveMode.Read)
+        ' The archive above is closed by its Using; GetEntry opens the file as it is then.
+        ZipArchive = Nothing
         EntryCount += 1
     End Sub
 
@@ -149,6 +149,9 @@ Public Class ZipPicture
     Public Function GetEntry(ByVal EntryName As String) As Byte()
         'ZIPファイル内のEntryNameという名前の圧縮ファイルを取り出す
         Dim data As Byte()
+        If ZipArchive Is Nothing Then
+            ZipArchive = New System.IO.Compression.ZipArchive(New IO.MemoryStream(IO.File.ReadAllBytes(ZipPath)), IO.Compression.ZipArchiveMode.Read)
+        End If
 
         ' Matches on Name, the last path segment, and returns the first match. It returns Nothing
         ' when there is no match.
