@@ -138,12 +138,12 @@ Public Class ZipPicture
         Return Convert.ToBase64String(dt)
     End Function
 
-    Public Sub Base64ToZip(ByVal Base64Strinh As String)
-        Dim DecBase64 As Byte() = Convert.FromBase64String(Base64Strinh)
-        Dim DeaMemory As New IO.MemoryStream(DecBase64)
+    Public Sub Base64ToZip(ByVal Base64String As String)
+        Dim DecBase64 As Byte() = Convert.FromBase64String(Base64String)
+        Dim DecodedMemory As New IO.MemoryStream(DecBase64)
         ' leaveOpen is True, so disposing the archive leaves the MemoryStream open. Reads after
         ' this come from the decoded data, not the temp file.
-        ZipArchive = New System.IO.Compression.ZipArchive(DeaMemory, IO.Compression.ZipArchiveMode.Read, True)
+        ZipArchive = New System.IO.Compression.ZipArchive(DecodedMemory, IO.Compression.ZipArchiveMode.Read, True)
     End Sub
 
     Public Function GetEntry(ByVal EntryName As String) As Byte()

@@ -18,7 +18,7 @@ Public Class LayerColor
         txtLayerName.ForeColor = Color.White
     End Sub
 
-    Public Sub ReSetCurrent()
+    Public Sub ResetCurrent()
         Me.BackColor = MyInitialColor
         txtLayerName.ForeColor = Color.Black
     End Sub

@@ -1,5 +1,5 @@
 /*
- * Stand-in for user32.dll, which no machine here has: the three functions that ColorPickForm's
+ * Stand-in for user32.dll, which no machine here has: the functions that ColorPickForm's
  * active-window capture calls, over Xlib. Built as libuser32.so (see the README), which Mono's
  * DllImport("user32.dll") finds on LD_LIBRARY_PATH.
  */
