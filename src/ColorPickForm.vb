@@ -247,7 +247,7 @@ Public Class ColorPickForm
     ''' </summary>
     Public Sub ChangeCurLayer(RequestLayer As LayerColor)
         'カレントレイヤーを更新
-        CurLayer.ReSetCurrent()
+        CurLayer.ResetCurrent()
         CurLayer = RequestLayer
         CurLayer.SetCurrent(_MyMainForm.picCurrentColor.BackColor)
         RePaintCurLayerColor()

@@ -320,7 +320,7 @@ Public Class MainForm
 
         Dim NodeList_directory As XmlNodeList           ' ディレクトリ情報用
         Dim NodeList_picture_size As XmlNodeList        ' 画像サイズ情報用
-        Dim NodeList_draw_parammeters As XmlNodeList    ' 迷彩データ拡大縮小パラメータ一覧用
+        Dim NodeList_draw_parameters As XmlNodeList     ' 迷彩データ拡大縮小パラメータ一覧用
         Dim NodeList_cell_size As XmlNodeList           ' メッシュセルサイズ情報用
         Dim NodeList_wsc_tab_color As XmlNodeList       ' WSCタブ初期表示色用
 
@@ -336,7 +336,6 @@ Public Class MainForm
         Dim MyBinaryData As Byte()
 
         Dim MyAssembly As System.Reflection.Assembly
-        Dim MyResourceName As String
 
         Dim index As Integer
 
@@ -368,8 +367,7 @@ Public Class MainForm
                 If File.Exists(MyConfig.ConfigFilePath) = False Then
                     RC = 1000
                     MyAssembly = System.Reflection.Assembly.GetExecutingAssembly()
-                    MyResourceName = "CamoMate." & ConfigFileName
-                    MyStream = MyAssembly.GetManifestResourceStream("CamoMate." & "CamoMate.config")
+                    MyStream = MyAssembly.GetManifestResourceStream("CamoMate.CamoMate.config")
                     MyBinaryReader = New BinaryReader(MyStream)
                     MyBinaryData = MyBinaryReader.ReadBytes(CInt(MyStream.Length))
 
@@ -421,17 +419,17 @@ Public Class MainForm
 
                 ' 拡大縮小パラメーターの抽出と整合チェック
                 RC = 1007
-                NodeList_draw_parammeters = ConfigFile.SelectNodes("/camomate/draw_parameters")
-                If NodeList_draw_parammeters.Count = 0 Then
+                NodeList_draw_parameters = ConfigFile.SelectNodes("/camomate/draw_parameters")
+                If NodeList_draw_parameters.Count = 0 Then
                     Throw New ApplicationException
                 End If
 
                 SortedList_NormalPtn = New SortedList(Of Integer, SIZE_PARM)
                 SortedList_DigitalPtn = New SortedList(Of Integer, SIZE_PARM)
 
-                For index = 0 To NodeList_draw_parammeters.Count - 1
+                For index = 0 To NodeList_draw_parameters.Count - 1
 
-                    NodeWork = NodeList_draw_parammeters.Item(index)
+                    NodeWork = NodeList_draw_parameters.Item(index)
 
                     RC = 1008
                     Dim id As String = NodeWork.Attributes("id").Value
@@ -504,8 +502,8 @@ Public Class MainForm
                 End If
 
                 MyConfig.NormalParameters = New List(Of SIZE_PARM)
-                For Each paramter As SIZE_PARM In SortedList_NormalPtn.Values
-                    MyConfig.NormalParameters.Add(paramter)
+                For Each parameter As SIZE_PARM In SortedList_NormalPtn.Values
+                    MyConfig.NormalParameters.Add(parameter)
                 Next
 
                 ' デジタル迷彩パラメータチェック
@@ -515,8 +513,8 @@ Public Class MainForm
                 End If
 
                 MyConfig.DigitalParameters = New List(Of SIZE_PARM)
-                For Each paramter As SIZE_PARM In SortedList_DigitalPtn.Values
-                    MyConfig.DigitalParameters.Add(paramter)
+                For Each parameter As SIZE_PARM In SortedList_DigitalPtn.Values
+                    MyConfig.DigitalParameters.Add(parameter)
                 Next
 
                 ' メッシュセルの寸法設定
@@ -1181,8 +1179,6 @@ Public Class MainForm
     End Sub
 
     Private Function GetCurrentLayerNo() As Integer
-        Dim MaxLayerNo As Integer = 0
-
         For ix As Integer = 0 To Me.LayerList.Count - 1
             Dim LayerInfo As MainForm.LAYER_OBJECT
             LayerInfo = Me.LayerList(ix)
@@ -1194,7 +1190,7 @@ Public Class MainForm
             End If
         Next
 
-        Return MaxLayerNo
+        Return 0
     End Function
 
     Private Sub numHaba_GotFocus(sender As Object, e As EventArgs) Handles numHaba.GotFocus, numTakasa.GotFocus, numExpansionRatio.GotFocus
@@ -1428,8 +1424,7 @@ Public Class MainForm
             End If
         End If
 
-        Dim XmlDoc As New Xml.XmlDocument
-        Dim MyFolderPath As String
+        Dim FilePath As String
 
         ' ファイル選択処理
 
@@ -1448,17 +1443,17 @@ Public Class MainForm
         If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' ファイルが選択された時の処理
 
-            MyFolderPath = ofd.FileName
+            FilePath = ofd.FileName
 
-            Dim RC As Integer = OpenFile_Proc(MyFolderPath)
+            Dim RC As Integer = OpenFile_Proc(FilePath)
             If RC = 0 Then
                 ' The image is drawn before the path and title change. The history entry was
                 ' already added inside OpenFile_Proc.
                 btnAllPaint_Click(Nothing, Nothing)
 
-                MyConfig.DataDirectory = Path.GetDirectoryName(MyFolderPath)
-                MyConfig.DataFilePath = MyFolderPath
-                MyConfig.DataName = Path.GetFileNameWithoutExtension(MyFolderPath)
+                MyConfig.DataDirectory = Path.GetDirectoryName(FilePath)
+                MyConfig.DataFilePath = FilePath
+                MyConfig.DataName = Path.GetFileNameWithoutExtension(FilePath)
 
                 ' タイトル設定
                 SetTitleDataName()
@@ -1489,8 +1484,8 @@ Public Class MainForm
         Dim ImageData As String
         Dim LayerNode As Xml.XmlNode
 
-        Dim CamoDataFileList As Xml.XmlNodeList       ' CamoMate用データファイル 引き伸ばし率項目一覧
-        Dim CamoDataPrtSizeList As Xml.XmlNodeList    ' CamoMate用データファイル 画像寸法項目一覧
+        Dim CamoDataExpRatioList As Xml.XmlNodeList   ' CamoMate用データファイル 引き伸ばし率項目一覧
+        Dim CamoDataSizeList As Xml.XmlNodeList       ' CamoMate用データファイル 画像寸法項目一覧
 
         Dim ExpMag As Single
 
@@ -1528,13 +1523,13 @@ Public Class MainForm
 
             ' 寸法重心
             workErrorCode = 3002
-            CamoDataPrtSizeList = XmlDoc.SelectNodes("/camomate_data/picture/size")
-            If CamoDataPrtSizeList.Count = 0 Then
+            CamoDataSizeList = XmlDoc.SelectNodes("/camomate_data/picture/size")
+            If CamoDataSizeList.Count = 0 Then
                 Throw New ApplicationException
             End If
 
             workErrorCode = 3003
-            PicInfoWork = CamoDataPrtSizeList.Item(0).InnerText.Split(","c)
+            PicInfoWork = CamoDataSizeList.Item(0).InnerText.Split(","c)
             ' The size text is "width, height". A missing height throws with code 3004, and a
             ' number that doesn't parse becomes 0, which the box refuses like any size outside its
             ' range (3003 or 3004).
@@ -1545,15 +1540,15 @@ Public Class MainForm
             Me.numTakasa.Value = ImageTakasa
 
             workErrorCode = 3005
-            CamoDataFileList = XmlDoc.SelectNodes("/camomate_data/picture/expansion_ratio")
-            If CamoDataFileList.Count = 0 Then
+            CamoDataExpRatioList = XmlDoc.SelectNodes("/camomate_data/picture/expansion_ratio")
+            If CamoDataExpRatioList.Count = 0 Then
                 Throw New ApplicationException
             End If
 
             workErrorCode = 3006
             ' A value that doesn't parse leaves ExpMag at 0, which the box refuses. "2.50" gives
             ' ExpRatio 250.
-            Single.TryParse(CamoDataFileList.Item(0).InnerText, ExpMag)
+            Single.TryParse(CamoDataExpRatioList.Item(0).InnerText, ExpMag)
             ExpRatio = CInt(ExpMag * 100)
             Me.numExpansionRatio.Value = ExpRatio
 
@@ -1620,7 +1615,7 @@ Public Class MainForm
 
                 ' レイヤー分割子組み立て用エリア
                 Dim layerX As LAYER_OBJECT
-                Dim ncolor As PropertyForm
+                Dim pf As PropertyForm
                 Dim ProWork As XmlNode
 
                 ' レイヤーの色設定
@@ -1638,12 +1633,12 @@ Public Class MainForm
 
                 workErrorCode = 3012
                 layerX.LayerForm = New LayerForm(Me, prpty_name, prpty_level)
-                ncolor = layerX.LayerForm.GetPropertyForm
+                pf = layerX.LayerForm.GetPropertyForm
 
                 workErrorCode = 3013
                 ' RGB packs red into the low byte as an OLE color, and FromOle reads it back, so
                 ' the color is (red, green, blue).
-                ncolor.ColorBox.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(red, green, blue))
+                pf.ColorBox.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(red, green, blue))
                 layerX.LayerButton = New Button
                 ToolTipMsg.SetToolTip(layerX.LayerButton, "カレントレイヤーを描画します")
 
@@ -1651,11 +1646,11 @@ Public Class MainForm
                 workErrorCode = 3014
                 Select Case prpty_type
                     Case "normal"
-                        ncolor.cmbLayerType.SelectedValue = 1
+                        pf.cmbLayerType.SelectedValue = 1
                     Case "digital"
-                        ncolor.cmbLayerType.SelectedValue = 2
+                        pf.cmbLayerType.SelectedValue = 2
                     Case "pattern"
-                        ncolor.cmbLayerType.SelectedValue = 3
+                        pf.cmbLayerType.SelectedValue = 3
                 End Select
 
                 ' Only normal and digital layers carry pattern_size and fill_ratio; background
@@ -1665,14 +1660,14 @@ Public Class MainForm
                     ' ※背景は要素の存在自体がありえない
                     workErrorCode = 3015
                     Dim PtrnSize As String = layerPrpty("pattern_size").InnerText
-                    ncolor.barCamoSize.Value = CInt(PtrnSize)
-                    ncolor.numCamoSize.Value = ncolor.barCamoSize.Value
+                    pf.barCamoSize.Value = CInt(PtrnSize)
+                    pf.numCamoSize.Value = pf.barCamoSize.Value
 
                     ' 濃度
                     workErrorCode = 3016
                     Dim fillRatio As String = layerPrpty("fill_ratio").InnerText
-                    ncolor.barFillRatio.Value = CInt(fillRatio)
-                    ncolor.numFillRatio.Value = ncolor.barFillRatio.Value
+                    pf.barFillRatio.Value = CInt(fillRatio)
+                    pf.numFillRatio.Value = pf.barFillRatio.Value
 
                 End If
 
@@ -1682,17 +1677,17 @@ Public Class MainForm
                     ' セルの大きさ
                     workErrorCode = 3017
                     Dim cellSize As String = layerPrpty("cell_size").InnerText
-                    ncolor.barCellSize.Value = CInt(cellSize)
-                    ncolor.numCellSize.Value = ncolor.barCellSize.Value
+                    pf.barCellSize.Value = CInt(cellSize)
+                    pf.numCellSize.Value = pf.barCellSize.Value
 
                     ' セルサイズ統一属性
                     workErrorCode = 3018
                     ' Digital layers need the unify attribute; only "yes" checks the box.
                     Dim UnifyFlag As String = layerPrpty("cell_size").Attributes("unify").Value
                     If UnifyFlag = "yes" Then
-                        ncolor.chkCellSize.Checked = True
+                        pf.chkCellSize.Checked = True
                     Else
-                        ncolor.chkCellSize.Checked = False
+                        pf.chkCellSize.Checked = False
                     End If
 
                 End If
@@ -1717,7 +1712,7 @@ Public Class MainForm
                         If pNo > 0 Then
                             ' ２個目以降のオブジェクト生成
                             workErrorCode = 3020
-                            ncolor.AddPatternParm()
+                            pf.AddPatternParm()
                         End If
 
                         PtrnWork = PtnSortedList.Item(pNo)
@@ -1726,7 +1721,7 @@ Public Class MainForm
                         ' a file must run 0, 1, 2... without gaps. Entry 0 already exists in a new
                         ' layer, and each later number adds one entry just before it is read.
                         ' CamoData_Save writes the numbers this way.
-                        ptn = ncolor.PtrnParmList.Item(pNo)
+                        ptn = pf.PtrnParmList.Item(pNo)
 
                         Dim PtrnChildName As String
                         For ix = 0 To PtrnWork.ChildNodes.Count - 1
@@ -2128,7 +2123,7 @@ Public Class MainForm
     '
     Private Function CamoData_SaveAs() As Integer
 
-        Dim MyFolderPath As String
+        Dim FilePath As String
 
         ' データファイルの保存
 
@@ -2150,13 +2145,13 @@ Public Class MainForm
         If fd.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' ファイルが選択された時の処理
 
-            MyFolderPath = fd.FileName
+            FilePath = fd.FileName
 
-            If CamoData_Save(MyFolderPath) = 0 Then
+            If CamoData_Save(FilePath) = 0 Then
                 ' データファイルの保存が成功した場合は処理を継続する
-                MyConfig.DataFilePath = MyFolderPath
-                MyConfig.DataDirectory = Path.GetDirectoryName(MyFolderPath)
-                MyConfig.DataName = Path.GetFileNameWithoutExtension(MyFolderPath)
+                MyConfig.DataFilePath = FilePath
+                MyConfig.DataDirectory = Path.GetDirectoryName(FilePath)
+                MyConfig.DataName = Path.GetFileNameWithoutExtension(FilePath)
 
                 ' タイトル設定
                 SetTitleDataName()
@@ -2201,7 +2196,7 @@ Public Class MainForm
         Dim PtrnNode As XmlNode
         Dim ChildNode As XmlNode
 
-        Dim ImageityCount As Integer
+        Dim PatternCount As Integer
 
         Dim workStep As Integer = 0
         Dim ZipPicture As New ZipPicture
@@ -2217,7 +2212,7 @@ Public Class MainForm
         Dim DataPtr As Integer
         Dim DataSpan As Integer
 
-        Dim layerProperty As LAYER_OBJECT
+        Dim LayerInfo As LAYER_OBJECT
 
         Try
             workStep = 2001
@@ -2243,9 +2238,9 @@ Public Class MainForm
             ' レイヤー要素の編集処理
             workStep = 2005
             LayerList = XmlDoc.SelectNodes("/camomate_data/layers")
-            For Each layerProperty In Me.LayerList
+            For Each LayerInfo In Me.LayerList
 
-                With layerProperty.LayerForm.GetPropertyForm
+                With LayerInfo.LayerForm.GetPropertyForm
 
                     LayerCount += 1
 
@@ -2343,15 +2338,15 @@ Public Class MainForm
                             workStep = 2011
                             PtrnNode = NodeWork2.AppendChild(XmlDoc.CreateNode(Xml.XmlNodeType.Element, "patterns", ""))
 
-                            ImageityCount = -1
+                            PatternCount = -1
                             For Each ptnWork As PropertyForm.PATTERN_PARAMETERS In .PtrnParmList
                                 Dim attr As XmlAttribute
                                 workStep = 2012
-                                ImageityCount += 1
+                                PatternCount += 1
 
                                 ChildNode = XmlDoc.CreateNode(Xml.XmlNodeType.Element, "pattern_parameter", "")
                                 attr = XmlDoc.CreateAttribute("no")
-                                attr.Value = ImageityCount.ToString
+                                attr.Value = PatternCount.ToString
                                 ChildNode.Attributes.Append(attr)
                                 PtrnNode.AppendChild(ChildNode)
 
