@@ -25,7 +25,7 @@ Partial Class PropertyForm
         Me.ColorBox = New System.Windows.Forms.PictureBox()
         Me.btnColorSetting = New System.Windows.Forms.Button()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.txtLayerNmae = New System.Windows.Forms.TextBox()
+        Me.txtLayerName = New System.Windows.Forms.TextBox()
         Me.lblLayerType = New System.Windows.Forms.Label()
         Me.cmbLayerType = New System.Windows.Forms.ComboBox()
         Me.PropertyPanel1 = New System.Windows.Forms.Panel()
@@ -79,13 +79,13 @@ Partial Class PropertyForm
         Me.Label2.TabIndex = 36
         Me.Label2.Text = "名前"
         '
-        'txtLayerNmae
+        'txtLayerName
         '
-        Me.txtLayerNmae.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.txtLayerNmae.Location = New System.Drawing.Point(153, 20)
-        Me.txtLayerNmae.Name = "txtLayerNmae"
-        Me.txtLayerNmae.Size = New System.Drawing.Size(205, 20)
-        Me.txtLayerNmae.TabIndex = 37
+        Me.txtLayerName.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.txtLayerName.Location = New System.Drawing.Point(153, 20)
+        Me.txtLayerName.Name = "txtLayerName"
+        Me.txtLayerName.Size = New System.Drawing.Size(205, 20)
+        Me.txtLayerName.TabIndex = 37
         '
         'lblLayerType
         '
@@ -261,7 +261,7 @@ Partial Class PropertyForm
         Me.Controls.Add(Me.PropertyPanel1)
         Me.Controls.Add(Me.cmbLayerType)
         Me.Controls.Add(Me.lblLayerType)
-        Me.Controls.Add(Me.txtLayerNmae)
+        Me.Controls.Add(Me.txtLayerName)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.btnColorSetting)
         Me.Controls.Add(Me.ColorBox)
@@ -283,7 +283,7 @@ Partial Class PropertyForm
     Friend WithEvents ColorBox As System.Windows.Forms.PictureBox
     Friend WithEvents btnColorSetting As System.Windows.Forms.Button
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents txtLayerNmae As System.Windows.Forms.TextBox
+    Friend WithEvents txtLayerName As System.Windows.Forms.TextBox
     Friend WithEvents lblLayerType As System.Windows.Forms.Label
     Friend WithEvents cmbLayerType As System.Windows.Forms.ComboBox
     Friend WithEvents PropertyPanel1 As System.Windows.Forms.Panel

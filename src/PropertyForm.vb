@@ -107,7 +107,7 @@ Public Class PropertyForm
         '初期化をInitializeComponent()呼び出しの後で追加します。
         MyMainForm = MainForm
         MyLayerName = LayerName
-        txtLayerNmae.Text = MyLayerName
+        txtLayerName.Text = MyLayerName
         MyLayerNo = LayerNo
         LayerBitmap = Nothing
 
@@ -185,26 +185,26 @@ Public Class PropertyForm
         PropertyPanelHeight1 = Me.Height
     End Sub
 
-    Public Sub Copy(ByRef CopyTerget As PropertyForm)
-        CopyTerget.ColorBox.BackColor = Me.ColorBox.BackColor
-        CopyTerget.cmbLayerType.SelectedIndex = Me.cmbLayerType.SelectedIndex
-        CopyTerget.numCamoSize.Minimum = Me.numCamoSize.Minimum
-        CopyTerget.numCamoSize.Maximum = Me.numCamoSize.Maximum
-        CopyTerget.numCamoSize.Value = Me.numCamoSize.Value
-        CopyTerget.numFillRatio.Minimum = Me.numFillRatio.Minimum
-        CopyTerget.numFillRatio.Maximum = Me.numFillRatio.Maximum
-        CopyTerget.numFillRatio.Value = Me.numFillRatio.Value
-        CopyTerget.numCellSize.Minimum = Me.numCellSize.Minimum
-        CopyTerget.numCellSize.Maximum = Me.numCellSize.Maximum
-        CopyTerget.numCellSize.Value = Me.numCellSize.Value
-        CopyTerget.chkCellSize.Checked = Me.chkCellSize.Checked
+    Public Sub Copy(ByRef CopyTarget As PropertyForm)
+        CopyTarget.ColorBox.BackColor = Me.ColorBox.BackColor
+        CopyTarget.cmbLayerType.SelectedIndex = Me.cmbLayerType.SelectedIndex
+        CopyTarget.numCamoSize.Minimum = Me.numCamoSize.Minimum
+        CopyTarget.numCamoSize.Maximum = Me.numCamoSize.Maximum
+        CopyTarget.numCamoSize.Value = Me.numCamoSize.Value
+        CopyTarget.numFillRatio.Minimum = Me.numFillRatio.Minimum
+        CopyTarget.numFillRatio.Maximum = Me.numFillRatio.Maximum
+        CopyTarget.numFillRatio.Value = Me.numFillRatio.Value
+        CopyTarget.numCellSize.Minimum = Me.numCellSize.Minimum
+        CopyTarget.numCellSize.Maximum = Me.numCellSize.Maximum
+        CopyTarget.numCellSize.Value = Me.numCellSize.Value
+        CopyTarget.chkCellSize.Checked = Me.chkCellSize.Checked
         If MyLayerType = 3 Then
-            Do While Not CopyTerget.PtrnParmList.Count = Me.PtrnParmList.Count
-                CopyTerget.AddPatternParm()
+            Do While Not CopyTarget.PtrnParmList.Count = Me.PtrnParmList.Count
+                CopyTarget.AddPatternParm()
             Loop
             Dim PtrnParm As PATTERN_PARAMETERS
             For i = 0 To Me.PtrnParmList.Count - 1
-                PtrnParm = CopyTerget.PtrnParmList(i)
+                PtrnParm = CopyTarget.PtrnParmList(i)
                 PtrnParm.btnClose.Enabled = Me.PtrnParmList(i).btnClose.Enabled
                 PtrnParm.numPtrnDensity.Value = Me.PtrnParmList(i).numPtrnDensity.Value
                 PtrnParm.numZoomRatio.Value = Me.PtrnParmList(i).numZoomRatio.Value
@@ -225,7 +225,7 @@ Public Class PropertyForm
                 End If
                 ' The list element is a copy of the structure, so it must be written back or the
                 ' changes are lost.
-                CopyTerget.PtrnParmList(i) = PtrnParm
+                CopyTarget.PtrnParmList(i) = PtrnParm
             Next
         End If
     End Sub
@@ -504,7 +504,7 @@ Public Class PropertyForm
     ' 概要　 : ボタンのクリックイベントハンドラ
     ' 説明　 : 色設定ダイアログを表示する
     '
-    Private Sub btnColorSetting_Click(ByVal sender As Object, ByVal Handle As System.EventArgs) Handles btnColorSetting.Click, ColorBox.Click
+    Private Sub btnColorSetting_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnColorSetting.Click, ColorBox.Click
         ' With Ctrl held, the standard colour dialog is used, sharing custom colours through the
         ' main form. The flag is cleared after that use.
         If MyMainForm._CtrlON Then
@@ -545,7 +545,7 @@ Public Class PropertyForm
     '
     ' 概要　 : テキストボックスのフォーカス解放イベントハンドラ
     '
-    Private Sub txtLayerNmae_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLayerNmae.LostFocus
+    Private Sub txtLayerNmae_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLayerName.LostFocus
         ' MyLayerName already holds the new text from TextChanged. On a duplicate, focus returns
         ' to the box but the name is not reverted.
         For Each LayerObject As MainForm.LAYER_OBJECT In MyMainForm.LayerList
@@ -553,7 +553,7 @@ Public Class PropertyForm
                 If Not .Equals(Me) Then
                     If .GetLayerName = MyLayerName Then
                         MessageBox.Show("レイヤーの名前が重複しています。", "レイヤー名エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        txtLayerNmae.Focus()
+                        txtLayerName.Focus()
                         Exit For
                     End If
                 End If
@@ -681,8 +681,8 @@ Public Class PropertyForm
                 MaskedBMP = New Bitmap(ImageHaba, ImageTakasa)
                 g2 = Graphics.FromImage(MaskedBMP)
                 Dim RectSrc As New Rectangle(5, 5, ImageHaba, ImageTakasa) '中央を切り取り
-                Dim RecrDst As New Rectangle(0, 0, ImageHaba, ImageTakasa)
-                g2.DrawImage(PicStretchs, RecrDst, RectSrc, GraphicsUnit.Pixel)
+                Dim RectDst As New Rectangle(0, 0, ImageHaba, ImageTakasa)
+                g2.DrawImage(PicStretchs, RectDst, RectSrc, GraphicsUnit.Pixel)
                 g2.Dispose()
                 ExpMaskedBMP.Dispose()
                 PicStretchs.Dispose()
@@ -692,12 +692,12 @@ Public Class PropertyForm
             ' on the grayscale map every pixel becomes black or white. A higher fill ratio raises
             ' the threshold and leaves more pixels black, and black becomes the layer colour
             ' below. A ratio of 50 gives 0.5.
-            Dim Value As Single = CSng(numFillRatio.Value) / 100
+            Dim Threshold As Single = CSng(numFillRatio.Value) / 100
             DrawMap = New Bitmap(ImageHaba, ImageTakasa)
             g = Graphics.FromImage(DrawMap)
             g.SmoothingMode = SmoothingMode.HighQuality
             g.PixelOffsetMode = PixelOffsetMode.HighQuality
-            AT.SetThreshold(Value)
+            AT.SetThreshold(Threshold)
             g.DrawImage(MaskedBMP, New Rectangle(0, 0, ImageHaba, ImageTakasa), 0, 0, ImageHaba, ImageTakasa, GraphicsUnit.Pixel, AT)
             MaskedBMP.Dispose()
             If MyLayerType = 2 Then
@@ -876,8 +876,8 @@ Public Class PropertyForm
     ' 概要　 : テキストボックスの値変更イベントハンドラ
     ' 説明　 : 値を変更時、レイヤー名称プロパティを変更する
     '
-    Private Sub txtLayerNmae_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLayerNmae.TextChanged
-        MyLayerName = txtLayerNmae.Text
+    Private Sub txtLayerNmae_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLayerName.TextChanged
+        MyLayerName = txtLayerName.Text
         MyMainForm.txtPropertyTitle.Text = MyLayerName & " のプロパティ"
         MyMainForm.DataSaved = False
         RaiseEvent LayerNameChanged()
@@ -890,39 +890,39 @@ Public Class PropertyForm
     Private Sub MeetNeighbours()
         ' Only the four grid cells next to each country's HomeLand are examined. A cell on the
         ' grid edge has no neighbour on that side.
-        For Each Victim As Country In Continent
+        For Each Nation As Country In Continent
             Dim NewNeighbour As Domain
-            With Victim.HomeLand
+            With Nation.HomeLand
                 If (.Y > 0) Then
                     NewNeighbour = Domains(.X, .Y - 1)
-                    Victim.Neighbours.Add(NewNeighbour.Owner)
-                    Victim.HomeLand.DomainUp = NewNeighbour
+                    Nation.Neighbours.Add(NewNeighbour.Owner)
+                    Nation.HomeLand.DomainUp = NewNeighbour
                 Else
-                    Victim.HomeLand.DomainUp.Owner = Victim
+                    Nation.HomeLand.DomainUp.Owner = Nation
                 End If
 
                 If (.Y < FieldsY - 1) Then
                     NewNeighbour = Domains(.X, .Y + 1)
-                    Victim.Neighbours.Add(NewNeighbour.Owner)
-                    Victim.HomeLand.DomainDown = NewNeighbour
+                    Nation.Neighbours.Add(NewNeighbour.Owner)
+                    Nation.HomeLand.DomainDown = NewNeighbour
                 Else
-                    Victim.HomeLand.DomainDown.Owner = Victim
+                    Nation.HomeLand.DomainDown.Owner = Nation
                 End If
 
                 If (.X > 0) Then
                     NewNeighbour = Domains(.X - 1, .Y)
-                    Victim.Neighbours.Add(NewNeighbour.Owner)
-                    Victim.HomeLand.DomainLeft = NewNeighbour
+                    Nation.Neighbours.Add(NewNeighbour.Owner)
+                    Nation.HomeLand.DomainLeft = NewNeighbour
                 Else
-                    Victim.HomeLand.DomainLeft.Owner = Victim
+                    Nation.HomeLand.DomainLeft.Owner = Nation
                 End If
 
                 If (.X < FieldsX - 1) Then
                     NewNeighbour = Domains(.X + 1, .Y)
-                    Victim.Neighbours.Add(NewNeighbour.Owner)
-                    Victim.HomeLand.DomainRight = NewNeighbour
+                    Nation.Neighbours.Add(NewNeighbour.Owner)
+                    Nation.HomeLand.DomainRight = NewNeighbour
                 Else
-                    Victim.HomeLand.DomainRight.Owner = Victim
+                    Nation.HomeLand.DomainRight.Owner = Nation
                 End If
             End With
         Next
@@ -1109,8 +1109,8 @@ Public Class PropertyForm
         g = Graphics.FromImage(LayerBitmap)
         g.SmoothingMode = SmoothingMode.HighQuality
         g.PixelOffsetMode = PixelOffsetMode.HighQuality
-        Dim RoopX As Integer
-        Dim RoopY As Integer
+        Dim FlipRnd As Integer
+        Dim RotateAngle As Integer
         ' This local generator shadows the Random field RNG for the rest of the function.
         Dim RNG As New XorShift128plus
         Dim ImgIdx As Integer
@@ -1137,7 +1137,7 @@ Public Class PropertyForm
         '処理中パターン最大サイズを出す
         BmpImageHaba = 0
         BmpImageTakasa = 0
-        Dim PtrnTmpCount As Integer = 0 '処理中の有効パターン数
+        Dim PtrnValidCount As Integer = 0 '処理中の有効パターン数
         Dim PtrnDensityTotal As Integer = 0 '処理中の有効パターン密度合計
         Dim InvalidImageCount As Integer = 0
         Dim ImageData As PATTERN_IMAGE_DATA
@@ -1199,26 +1199,26 @@ Public Class PropertyForm
 
         ' Entries without a PatternImage are left out of sizes and densities. When none is valid,
         ' an empty bitmap is returned.
-        PtrnTmpCount = Me.PtrnParmList.Count - InvalidImageCount '有効パターンカウント
+        PtrnValidCount = Me.PtrnParmList.Count - InvalidImageCount '有効パターンカウント
 
-        If PtrnTmpCount = 0 Then
+        If PtrnValidCount = 0 Then
             g.Dispose()
             Return LayerBitmap
         End If
 
         '平均サイズを出す
-        BmpImageHaba = Math.Round(BmpImageHaba / PtrnTmpCount) '平均幅
-        BmpImageTakasa = Math.Round(BmpImageTakasa / PtrnTmpCount) '平均高さ
-        Dim IntevalPointX As Integer
-        Dim IntevalPointY As Integer
+        BmpImageHaba = Math.Round(BmpImageHaba / PtrnValidCount) '平均幅
+        BmpImageTakasa = Math.Round(BmpImageTakasa / PtrnValidCount) '平均高さ
+        Dim IntervalPointX As Integer
+        Dim IntervalPointY As Integer
 
-        IntevalPointX = Math.Round(BmpImageHaba * 100 / PtrnDensityTotal) '密度をスキャン
-        IntevalPointY = Math.Round(BmpImageTakasa * 100 / PtrnDensityTotal) '密度をスキャン
+        IntervalPointX = Math.Round(BmpImageHaba * 100 / PtrnDensityTotal) '密度をスキャン
+        IntervalPointY = Math.Round(BmpImageTakasa * 100 / PtrnDensityTotal) '密度をスキャン
         BufBitmap = Nothing
         '開始地点
-        For Y = 0 - IntevalPointY To ImageTakasa Step IntevalPointY
-            For X = 0 - IntevalPointX To ImageHaba Step IntevalPointX
-                If PtrnTmpCount = 1 Then
+        For Y = 0 - IntervalPointY To ImageTakasa Step IntervalPointY
+            For X = 0 - IntervalPointX To ImageHaba Step IntervalPointX
+                If PtrnValidCount = 1 Then
                     ImgIdx = PtrnParmList.FindIndex(Function(p) p.PatternImage IsNot Nothing) '有効なパターン1つのみの場合はその行(確率処理をスキップ)
                 Else '複数ある場合は密度に応じて確率処理
                     ' Weighted pick over the valid images by density. With densities 30 and 70, a
@@ -1236,26 +1236,26 @@ Public Class PropertyForm
                 '反転確率スキャン
                 If Me.PtrnParmList(ImgIdx).chkRndReverseLR.Checked AndAlso Me.PtrnParmList(ImgIdx).chkRndReverseUD.Checked Then '上下左右
                     ' Each of the four orientations gets a 25% share.
-                    RoopX = RNG.Next(0, 100)
-                    If RoopX < 25 Then
+                    FlipRnd = RNG.Next(0, 100)
+                    If FlipRnd < 25 Then
                         BufBitmap = ImageDataList.Item(ImgIdx).PasteImgTL
-                    ElseIf RoopX < 50 Then
+                    ElseIf FlipRnd < 50 Then
                         BufBitmap = ImageDataList(ImgIdx).PasteImgTR
-                    ElseIf RoopX < 75 Then
+                    ElseIf FlipRnd < 75 Then
                         BufBitmap = ImageDataList(ImgIdx).PasteImgBL
                     Else
                         BufBitmap = ImageDataList(ImgIdx).PasteImgBR
                     End If
                 ElseIf Me.PtrnParmList(ImgIdx).chkRndReverseLR.Checked Then
-                    RoopX = RNG.Next(0, 100)
-                    If RoopX < 50 Then
+                    FlipRnd = RNG.Next(0, 100)
+                    If FlipRnd < 50 Then
                         BufBitmap = ImageDataList(ImgIdx).PasteImgTL
                     Else
                         BufBitmap = ImageDataList(ImgIdx).PasteImgTR
                     End If
                 ElseIf Me.PtrnParmList(ImgIdx).chkRndReverseUD.Checked Then
-                    RoopX = RNG.Next(0, 100)
-                    If RoopX < 50 Then
+                    FlipRnd = RNG.Next(0, 100)
+                    If FlipRnd < 50 Then
                         BufBitmap = ImageDataList(ImgIdx).PasteImgTL
                     Else
                         BufBitmap = ImageDataList(ImgIdx).PasteImgBL
@@ -1267,8 +1267,8 @@ Public Class PropertyForm
                 If Me.PtrnParmList(ImgIdx).chkRndRotate.Checked Then '回転
                     Dim RotateSize As Integer = ImageDataList(ImgIdx).RotateAreaSize
                     SrcRect = New Rectangle(0, 0, RotateSize, RotateSize)
-                    RoopY = RNG.Next(0, 360) '角度決定
-                    BufBitmap = RotateImage(BufBitmap, RoopY, RotateSize)
+                    RotateAngle = RNG.Next(0, 360) '角度決定
+                    BufBitmap = RotateImage(BufBitmap, RotateAngle, RotateSize)
                     '回転後に加工する。
                     PasteG = Graphics.FromImage(BufBitmap)
                     PasteG.InterpolationMode = InterpolationMode.NearestNeighbor
@@ -1277,13 +1277,13 @@ Public Class PropertyForm
                     BufBitmap.MakeTransparent(ColMap(0).NewColor)
                     SrcRect = New Rectangle(0, 0, RotateSize, RotateSize)
                     ' Each pattern is placed at a random offset within its grid step.
-                    DstRect = New Rectangle(X + RNG.Next(0, IntevalPointX), Y + RNG.Next(0, IntevalPointY), RotateSize, RotateSize)
+                    DstRect = New Rectangle(X + RNG.Next(0, IntervalPointX), Y + RNG.Next(0, IntervalPointY), RotateSize, RotateSize)
                     g.DrawImage(BufBitmap, DstRect, SrcRect, GraphicsUnit.Pixel)
                     PasteG.Dispose()
                     BufBitmap.Dispose()
                 Else
                     SrcRect = New Rectangle(0, 0, BufBitmap.Width, BufBitmap.Height)
-                    DstRect = New Rectangle(X + RNG.Next(0, IntevalPointX), Y + RNG.Next(0, IntevalPointY), BufBitmap.Width, BufBitmap.Height)
+                    DstRect = New Rectangle(X + RNG.Next(0, IntervalPointX), Y + RNG.Next(0, IntervalPointY), BufBitmap.Width, BufBitmap.Height)
                     g.DrawImage(BufBitmap, DstRect, SrcRect, GraphicsUnit.Pixel)
                 End If
             Next
@@ -1308,42 +1308,42 @@ Public Class PropertyForm
     ''' </summary>
     Public Function RotateImage(SourceBitmap As Bitmap, angle As Integer, RotateAreaSize As Integer) As Bitmap
         Dim newBmp As New Bitmap(RotateAreaSize, RotateAreaSize)
-        Dim TBoxGraHigh As Graphics = Graphics.FromImage(newBmp)
+        Dim g As Graphics = Graphics.FromImage(newBmp)
 
         Dim radian As Single = CSng(Math.PI / 180)
 
         Dim x As Integer = 0
         Dim y As Integer = 0
 
-        TBoxGraHigh.SmoothingMode = SmoothingMode.HighQuality
-        TBoxGraHigh.PixelOffsetMode = PixelOffsetMode.HighQuality
+        g.SmoothingMode = SmoothingMode.HighQuality
+        g.PixelOffsetMode = PixelOffsetMode.HighQuality
         ' The white background lets the later threshold and remap make the area around the rotated
         ' image transparent.
-        TBoxGraHigh.FillRectangle(Brushes.White, 0, 0, RotateAreaSize, RotateAreaSize)
-        TBoxGraHigh.ResetTransform()
+        g.FillRectangle(Brushes.White, 0, 0, RotateAreaSize, RotateAreaSize)
+        g.ResetTransform()
 
         Select Case True
             Case angle <= 90
                 x = SourceBitmap.Height * Math.Sin(angle * radian)
-                TBoxGraHigh.TranslateTransform(x, 0)
+                g.TranslateTransform(x, 0)
             Case angle <= 180
                 x = SourceBitmap.Height * Math.Cos((angle - 90) * radian) +
                     SourceBitmap.Width * Math.Sin((angle - 90) * radian)
                 y = SourceBitmap.Height * Math.Sin((angle - 90) * radian)
-                TBoxGraHigh.TranslateTransform(x, y)
+                g.TranslateTransform(x, y)
             Case angle <= 270
                 x = SourceBitmap.Width * Math.Cos(angle * radian)
                 y = SourceBitmap.Height * Math.Cos(angle * radian) +
                     SourceBitmap.Width * Math.Sin(angle * radian)
-                TBoxGraHigh.TranslateTransform(-x, -y)
+                g.TranslateTransform(-x, -y)
             Case Else
                 y = SourceBitmap.Width * Math.Sin(angle * radian)
-                TBoxGraHigh.TranslateTransform(0, -y)
+                g.TranslateTransform(0, -y)
         End Select
 
-        TBoxGraHigh.RotateTransform(angle)
-        TBoxGraHigh.DrawImage(SourceBitmap, 0, 0)
-        TBoxGraHigh.Dispose()
+        g.RotateTransform(angle)
+        g.DrawImage(SourceBitmap, 0, 0)
+        g.Dispose()
 
         Return newBmp
 

@@ -7,15 +7,15 @@ Public Class PropertyTests
     Public Sub Rename_ShowsInPanelAndTitle_AndADuplicateIsRefused()
         Main.btnLayerAdd.PerformClick()
         Dim p = Layer("レイヤー1").LayerForm.GetPropertyForm
-        p.txtLayerNmae.Text = "森"
+        p.txtLayerName.Text = "森"
         Assert.Equal("森", Main.LayerList(1).LayerForm.txtLayerName.Text)
         Assert.Equal("森 のプロパティ", Main.txtPropertyTitle.Text)
-        Assert.Empty(Answer(DialogResult.OK, Sub() Run(p, "txtLayerNmae_LostFocus", p.txtLayerNmae, EventArgs.Empty)))
+        Assert.Empty(Answer(DialogResult.OK, Sub() Run(p, "txtLayerNmae_LostFocus", p.txtLayerName, EventArgs.Empty)))
 
-        p.txtLayerNmae.Text = "背景"
-        Dim seen = Answer(DialogResult.OK, Sub() Run(p, "txtLayerNmae_LostFocus", p.txtLayerNmae, EventArgs.Empty))
+        p.txtLayerName.Text = "背景"
+        Dim seen = Answer(DialogResult.OK, Sub() Run(p, "txtLayerNmae_LostFocus", p.txtLayerName, EventArgs.Empty))
         Assert.Equal({"レイヤー名エラー|レイヤーの名前が重複しています。"}, seen)
-        p.txtLayerNmae.Text = "森"
+        p.txtLayerName.Text = "森"
     End Sub
 
     <Fact>
