@@ -44,7 +44,7 @@ Partial Class ColorPickForm
         Me.btnOK = New System.Windows.Forms.Button()
         Me.picSliderSotowaku = New System.Windows.Forms.PictureBox()
         Me.picPickerSotowaku = New System.Windows.Forms.PictureBox()
-        Me.picHeuArrow = New System.Windows.Forms.PictureBox()
+        Me.picHueArrow = New System.Windows.Forms.PictureBox()
         Me.picHueSliderArrowArea = New System.Windows.Forms.PictureBox()
         Me.lblTest = New System.Windows.Forms.Label()
         Me.tabColorPicker = New System.Windows.Forms.TabControl()
@@ -66,7 +66,7 @@ Partial Class ColorPickForm
         Me.picPickerPointW = New System.Windows.Forms.PictureBox()
         Me.Label10 = New System.Windows.Forms.Label()
         Me.txtHexRGB = New System.Windows.Forms.TextBox()
-        Me.RayerScrollPanel = New System.Windows.Forms.Panel()
+        Me.LayerScrollPanel = New System.Windows.Forms.Panel()
         Me.lblNewColor = New System.Windows.Forms.Label()
         Me.lblOldColor = New System.Windows.Forms.Label()
         Me.LayerColorPanel = New System.Windows.Forms.TableLayoutPanel()
@@ -83,7 +83,7 @@ Partial Class ColorPickForm
         CType(Me.numRGB_R, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picSliderSotowaku, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picPickerSotowaku, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.picHeuArrow, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picHueArrow, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picHueSliderArrowArea, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.tabColorPicker.SuspendLayout()
         Me.tabWebSafeColor.SuspendLayout()
@@ -95,7 +95,7 @@ Partial Class ColorPickForm
         CType(Me.picScreenShot, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picPickerPointB, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picPickerPointW, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.RayerScrollPanel.SuspendLayout()
+        Me.LayerScrollPanel.SuspendLayout()
         Me.SuspendLayout()
         '
         'picPickerBox
@@ -288,14 +288,14 @@ Partial Class ColorPickForm
         Me.picPickerSotowaku.TabIndex = 43
         Me.picPickerSotowaku.TabStop = False
         '
-        'picHeuArrow
+        'picHueArrow
         '
-        Me.picHeuArrow.Image = CType(resources.GetObject("picHeuArrow.Image"), System.Drawing.Image)
-        Me.picHeuArrow.Location = New System.Drawing.Point(286, 54)
-        Me.picHeuArrow.Name = "picHeuArrow"
-        Me.picHeuArrow.Size = New System.Drawing.Size(45, 32)
-        Me.picHeuArrow.TabIndex = 46
-        Me.picHeuArrow.TabStop = False
+        Me.picHueArrow.Image = CType(resources.GetObject("picHueArrow.Image"), System.Drawing.Image)
+        Me.picHueArrow.Location = New System.Drawing.Point(286, 54)
+        Me.picHueArrow.Name = "picHueArrow"
+        Me.picHueArrow.Size = New System.Drawing.Size(45, 32)
+        Me.picHueArrow.TabIndex = 46
+        Me.picHueArrow.TabStop = False
         '
         'picHueSliderArrowArea
         '
@@ -562,19 +562,19 @@ Partial Class ColorPickForm
         Me.txtHexRGB.Text = "CCCCCC"
         Me.txtHexRGB.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
-        'RayerScrollPanel
+        'LayerScrollPanel
         '
-        Me.RayerScrollPanel.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.LayerScrollPanel.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.RayerScrollPanel.AutoScroll = True
-        Me.RayerScrollPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.RayerScrollPanel.Controls.Add(Me.lblNewColor)
-        Me.RayerScrollPanel.Controls.Add(Me.lblOldColor)
-        Me.RayerScrollPanel.Controls.Add(Me.LayerColorPanel)
-        Me.RayerScrollPanel.Location = New System.Drawing.Point(22, 341)
-        Me.RayerScrollPanel.Name = "RayerScrollPanel"
-        Me.RayerScrollPanel.Size = New System.Drawing.Size(309, 225)
-        Me.RayerScrollPanel.TabIndex = 63
+        Me.LayerScrollPanel.AutoScroll = True
+        Me.LayerScrollPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.LayerScrollPanel.Controls.Add(Me.lblNewColor)
+        Me.LayerScrollPanel.Controls.Add(Me.lblOldColor)
+        Me.LayerScrollPanel.Controls.Add(Me.LayerColorPanel)
+        Me.LayerScrollPanel.Location = New System.Drawing.Point(22, 341)
+        Me.LayerScrollPanel.Name = "LayerScrollPanel"
+        Me.LayerScrollPanel.Size = New System.Drawing.Size(309, 225)
+        Me.LayerScrollPanel.TabIndex = 63
         '
         'lblNewColor
         '
@@ -652,7 +652,7 @@ Partial Class ColorPickForm
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOK)
         Me.Controls.Add(Me.btnResetColor)
-        Me.Controls.Add(Me.RayerScrollPanel)
+        Me.Controls.Add(Me.LayerScrollPanel)
         Me.Controls.Add(Me.txtHexRGB)
         Me.Controls.Add(Me.Label10)
         Me.Controls.Add(Me.picPickerPointW)
@@ -677,7 +677,7 @@ Partial Class ColorPickForm
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.picSliderSotowaku)
         Me.Controls.Add(Me.picPickerSotowaku)
-        Me.Controls.Add(Me.picHeuArrow)
+        Me.Controls.Add(Me.picHueArrow)
         Me.Controls.Add(Me.picHueSliderArrowArea)
         Me.KeyPreview = True
         Me.MaximizeBox = False
@@ -697,7 +697,7 @@ Partial Class ColorPickForm
         CType(Me.numRGB_R, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.picSliderSotowaku, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.picPickerSotowaku, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.picHeuArrow, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picHueArrow, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.picHueSliderArrowArea, System.ComponentModel.ISupportInitialize).EndInit()
         Me.tabColorPicker.ResumeLayout(False)
         Me.tabWebSafeColor.ResumeLayout(False)
@@ -710,8 +710,8 @@ Partial Class ColorPickForm
         CType(Me.picScreenShot, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.picPickerPointB, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.picPickerPointW, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.RayerScrollPanel.ResumeLayout(False)
-        Me.RayerScrollPanel.PerformLayout()
+        Me.LayerScrollPanel.ResumeLayout(False)
+        Me.LayerScrollPanel.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -737,7 +737,7 @@ Partial Class ColorPickForm
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents picSliderSotowaku As System.Windows.Forms.PictureBox
     Friend WithEvents picPickerSotowaku As System.Windows.Forms.PictureBox
-    Friend WithEvents picHeuArrow As System.Windows.Forms.PictureBox
+    Friend WithEvents picHueArrow As System.Windows.Forms.PictureBox
     Friend WithEvents picHueSliderArrowArea As System.Windows.Forms.PictureBox
     Friend WithEvents lblTest As System.Windows.Forms.Label
     Friend WithEvents tabColorPicker As System.Windows.Forms.TabControl
@@ -755,7 +755,7 @@ Partial Class ColorPickForm
     Friend WithEvents picPickerPointW As System.Windows.Forms.PictureBox
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents txtHexRGB As System.Windows.Forms.TextBox
-    Friend WithEvents RayerScrollPanel As System.Windows.Forms.Panel
+    Friend WithEvents LayerScrollPanel As System.Windows.Forms.Panel
     Friend WithEvents LayerColorPanel As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents lblNewColor As System.Windows.Forms.Label
     Friend WithEvents lblOldColor As System.Windows.Forms.Label

@@ -97,16 +97,16 @@ Public Class ColorPickForm
         picHueSliderArrowArea.BackColor = BackColor
 
         '色相用グラデーションの設定
-        Dim a As Integer = 255
-        Dim g As Integer = 0
-        Dim r As Integer = 0
+        Dim red As Integer = 255
+        Dim green As Integer = 0
+        Dim blue As Integer = 0
         ' Each row is a per-step change to the three channels, applied 255 times. The rows run
         ' red→yellow→green→cyan→blue→magenta→red, giving 1 + 6 × 255 = 1531 colors.
         Dim changeColor As Integer(,) = {{0, +1, 0}, {-1, 0, 0}, {0, 0, +1}, {0, -1, 0}, {+1, 0, 0}, {0, 0, -1}}
 
         Dim s As Integer
         Dim SliderColorMap As New List(Of Color)
-        SliderColorMap.Add(ColorTranslator.FromOle(RGB(a, g, r)))
+        SliderColorMap.Add(ColorTranslator.FromOle(RGB(red, green, blue)))
         ' Length counts all 18 elements, so dividing by 3 gives the 6 rows.
         For s = 0 To (changeColor.Length / 3) - 1
             Dim dr As Integer = changeColor(s, 0)
@@ -114,10 +114,10 @@ Public Class ColorPickForm
             Dim db As Integer = changeColor(s, 2)
             Dim i As Integer
             For i = 1 To 255
-                a += dr
-                g += dg
-                r += db
-                SliderColorMap.Add(ColorTranslator.FromOle(RGB(a, g, r)))
+                red += dr
+                green += dg
+                blue += db
+                SliderColorMap.Add(ColorTranslator.FromOle(RGB(red, green, blue)))
             Next i
         Next
         Dim HueSliderImage As New Bitmap(picHueSlider.Width, picHueSlider.Height)
@@ -168,7 +168,7 @@ Public Class ColorPickForm
         tabColorPicker.DrawMode = TabDrawMode.OwnerDrawFixed
 
         'Webセーフカラーを各タブに設定
-        Dim i2 As Integer = -1
+        Dim wscNo As Integer = -1
         Dim y As Integer
         Dim x As Integer
         ' The 14 rows × 18 columns read WscList row by row, indexes 0 to 251, and Nothing entries
@@ -176,10 +176,10 @@ Public Class ColorPickForm
         ' FormClosing takes them out again.
         For y = 0 To 13
             For x = 0 To 17
-                i2 += 1
-                If _MyMainForm.WscList(i2) IsNot Nothing Then
-                    pnlSafeColorMatrix.Controls.Add(_MyMainForm.WscList(i2), x, y)
-                    AddHandler _MyMainForm.WscList(i2).MouseEnter, AddressOf picwsc_MouseEnter
+                wscNo += 1
+                If _MyMainForm.WscList(wscNo) IsNot Nothing Then
+                    pnlSafeColorMatrix.Controls.Add(_MyMainForm.WscList(wscNo), x, y)
+                    AddHandler _MyMainForm.WscList(wscNo).MouseEnter, AddressOf picwsc_MouseEnter
                 End If
             Next
         Next
@@ -189,10 +189,9 @@ Public Class ColorPickForm
 
 
         'メインフォームにあるレイヤー分のカラー設定コントロールを生成して追加
-        Dim i3 As Integer = -1
+        Dim RowNo As Integer = -1
         Dim LayerName As String
         Dim LayerBackColor As Color
-        Dim InitialRGBflg As Boolean
         Dim NewLayerColor As LayerColor
         Dim j As Integer
 
@@ -201,12 +200,9 @@ Public Class ColorPickForm
         For j = _MyMainForm.LayerList.Count - 1 To 0 Step -1
             Dim LyObj As LAYER_OBJECT = _MyMainForm.LayerList.Item(j)
             LayerName = LyObj.LayerForm.GetLayerName()
-            LyObj = _MyMainForm.LayerList.Item(j)
             LayerBackColor = LyObj.LayerForm.GetPropertyForm.ColorBox.BackColor
-            InitialRGBflg = False
             NewLayerColor = New LayerColor(Me, LayerName, LayerBackColor)
             ColorList.Add(NewLayerColor)
-            LyObj = _MyMainForm.LayerList.Item(j)
             ' The layer marked with the current colour is taken as current. Its button can't tell:
             ' Mono reports every control of the main form disabled while this dialog is modal.
             If LyObj.LayerForm.BackColor = _MyMainForm.picCurrentColor.BackColor Then
@@ -216,8 +212,8 @@ Public Class ColorPickForm
                 Me.Text = String.Format("レイヤー色の設定 - {0}", CurLayer.txtLayerName.Text)
             End If
             LayerColorPanel.Height = (NewLayerColor.Height + 6) * LayerColorPanel.RowCount
-            i3 += 1
-            LayerColorPanel.Controls.Add(NewLayerColor, 0, i3)
+            RowNo += 1
+            LayerColorPanel.Controls.Add(NewLayerColor, 0, RowNo)
         Next j
 
         ' Restores the image and toolbar position kept from the last time the dialog closed.
@@ -459,7 +455,7 @@ Public Class ColorPickForm
 
     Private Sub numRGB_R_ValueChanged(sender As Object, e As EventArgs)
         'rgbの値が変わったらhsvとピックバーの色味も補正
-        Dim bkNum = numHSV_H.Value
+        Dim OldHue = numHSV_H.Value
         ' Only R is set, so G and B in ColorCalc must still hold the current color.
         ColorCalc.RGB.R = Convert.ToInt32(numRGB_R.Value)
         ColorCalc.Calculation()
@@ -469,7 +465,7 @@ Public Class ColorPickForm
         numHSV_H.Value = CInt(Math.Round(ColorCalc.HSV.H))
         numHSV_S.Value = CInt(Math.Round(ColorCalc.HSV.S * 100))
         numHSV_V.Value = CInt(Math.Round(ColorCalc.HSV.V * 100))
-        If bkNum <> numHSV_H.Value Then
+        If OldHue <> numHSV_H.Value Then
             PickerBox_ColorSetting()
         Else
             DrawPickerPointer()
@@ -491,7 +487,7 @@ Public Class ColorPickForm
 
     Private Sub numRGB_G_ValueChanged(sender As Object, e As EventArgs)
         'rgbの値が変わったらhsvとピックバーの色味も補正
-        Dim bkNum = numHSV_H.Value
+        Dim OldHue = numHSV_H.Value
         ColorCalc.RGB.G = Convert.ToInt32(numRGB_G.Value)
         ColorCalc.Calculation()
         RemoveHandler numHSV_H.ValueChanged, AddressOf numHSV_H_ValueChanged
@@ -500,7 +496,7 @@ Public Class ColorPickForm
         numHSV_S.Value = CInt(Math.Round(ColorCalc.HSV.S * 100))
         numHSV_V.Value = CInt(Math.Round(ColorCalc.HSV.V * 100))
         numHSV_H.Value = CInt(Math.Round(ColorCalc.HSV.H))
-        If bkNum <> numHSV_H.Value Then
+        If OldHue <> numHSV_H.Value Then
             PickerBox_ColorSetting()
         Else
             DrawPickerPointer()
@@ -522,7 +518,7 @@ Public Class ColorPickForm
 
     Private Sub numRGB_B_ValueChanged(sender As Object, e As EventArgs)
         'rgbの値が変わったらhsvとピックバーの色味も補正
-        Dim bkNum = numHSV_H.Value
+        Dim OldHue = numHSV_H.Value
         ColorCalc.RGB.B = Convert.ToInt32(numRGB_B.Value)
         ColorCalc.Calculation()
         RemoveHandler numHSV_H.ValueChanged, AddressOf numHSV_H_ValueChanged
@@ -531,7 +527,7 @@ Public Class ColorPickForm
         numHSV_S.Value = CInt(Math.Round(ColorCalc.HSV.S * 100))
         numHSV_V.Value = CInt(Math.Round(ColorCalc.HSV.V * 100))
         numHSV_H.Value = CInt(Math.Round(ColorCalc.HSV.H))
-        If bkNum <> numHSV_H.Value Then
+        If OldHue <> numHSV_H.Value Then
             PickerBox_ColorSetting()
         Else
             DrawPickerPointer()
@@ -651,10 +647,10 @@ Public Class ColorPickForm
         Dim PickerColorMatrixImage As New Bitmap(picPickerBox.Width + 1, picPickerBox.Height + 1)
         Dim x As Integer = 0
         Dim y As Integer = 0
-        Dim DarectAccess As System.Drawing.Imaging.BitmapData = Nothing
+        Dim DirectAccess As System.Drawing.Imaging.BitmapData = Nothing
         ' The bits are locked as 24-bit RGB so DirectSetPixel can write three bytes per pixel. The
         ' writes reach the bitmap when UnlockBits runs.
-        DarectAccess = PickerColorMatrixImage.LockBits(
+        DirectAccess = PickerColorMatrixImage.LockBits(
                                                 New Rectangle(0, 0, PickerColorMatrixImage.Width, PickerColorMatrixImage.Height),
                                                 Imaging.ImageLockMode.ReadWrite,
                                                          Imaging.PixelFormat.Format24bppRgb)
@@ -667,15 +663,15 @@ Public Class ColorPickForm
                 ColorCalc.HSV.V = j
                 ColorCalc.Calculation()
                 Dim PickerColor As Color = Color.FromArgb(ColorCalc.RGB.R, ColorCalc.RGB.G, ColorCalc.RGB.B)
-                DirectSetPixel(DarectAccess, x, y, PickerColor)
+                DirectSetPixel(DirectAccess, x, y, PickerColor)
                 y += 1
             Next j
             x += 1
             y = 0
         Next i
         picPickerBox.Image = PickerColorMatrixImage
-        PickerColorMatrixImage.UnlockBits(DarectAccess)
-        DarectAccess = Nothing
+        PickerColorMatrixImage.UnlockBits(DirectAccess)
+        DirectAccess = Nothing
 
         PickerColorMatrix = New Bitmap(picPickerBox.Image)
         ' The first call comes from Load, before the pointer bitmaps exist.
@@ -691,11 +687,11 @@ Public Class ColorPickForm
         ' over the value. Example with a 256 px slider: H=180 gives Top + 180 × 254 / 360 = Top +
         ' 127, minus 10.
         If numHSV_H.Value = 0 Then
-            picHeuArrow.Top = picHueSliderArrowArea.Top + picHueSlider.Height - 2 - 10
+            picHueArrow.Top = picHueSliderArrowArea.Top + picHueSlider.Height - 2 - 10
         ElseIf numHSV_H.Value = 360 Then
-            picHeuArrow.Top = picHueSliderArrowArea.Top - 10
+            picHueArrow.Top = picHueSliderArrowArea.Top - 10
         Else
-            picHeuArrow.Top = Math.Round(picHueSliderArrowArea.Top + (360 - numHSV_H.Value) * ((picHueSlider.Height - 2) / 360)) - 10
+            picHueArrow.Top = Math.Round(picHueSliderArrowArea.Top + (360 - numHSV_H.Value) * ((picHueSlider.Height - 2) / 360)) - 10
         End If
         Refresh()
     End Sub
@@ -861,7 +857,7 @@ Public Class ColorPickForm
     ''' lowers it, by the distance times _hAdd. Example: Y=10 gives +6 × 1.40625 ≈ 8.4. The result
     ''' is clamped to 0..360.
     ''' </summary>
-    Private Sub picHeuArrow_MouseDown_MouseMove(sender As Object, e As MouseEventArgs) Handles picHeuArrow.MouseDown, picHeuArrow.MouseMove
+    Private Sub picHueArrow_MouseDown_MouseMove(sender As Object, e As MouseEventArgs) Handles picHueArrow.MouseDown, picHueArrow.MouseMove
         Dim c As Decimal
         If e.Y < 0 OrElse e.Button <> Windows.Forms.MouseButtons.Left Then
             'なにもしない

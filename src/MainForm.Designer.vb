@@ -76,7 +76,7 @@ Partial Class MainForm
         Me.btnLayerUp = New System.Windows.Forms.Button()
         Me.btnLayerDelete = New System.Windows.Forms.Button()
         Me.btnLayerAdd = New System.Windows.Forms.Button()
-        Me.RayerScrollPanel = New System.Windows.Forms.Panel()
+        Me.LayerScrollPanel = New System.Windows.Forms.Panel()
         Me.LayerTable = New System.Windows.Forms.TableLayoutPanel()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.PropertyFormPanel = New System.Windows.Forms.Panel()
@@ -107,7 +107,7 @@ Partial Class MainForm
         Me.SplitContainer3.Panel1.SuspendLayout()
         Me.SplitContainer3.Panel2.SuspendLayout()
         Me.SplitContainer3.SuspendLayout()
-        Me.RayerScrollPanel.SuspendLayout()
+        Me.LayerScrollPanel.SuspendLayout()
         CType(Me.barZoomSize, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Panel1.SuspendLayout()
         CType(Me.picCamouflage, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -541,7 +541,7 @@ Partial Class MainForm
         Me.SplitContainer3.Panel1.Controls.Add(Me.btnLayerUp)
         Me.SplitContainer3.Panel1.Controls.Add(Me.btnLayerDelete)
         Me.SplitContainer3.Panel1.Controls.Add(Me.btnLayerAdd)
-        Me.SplitContainer3.Panel1.Controls.Add(Me.RayerScrollPanel)
+        Me.SplitContainer3.Panel1.Controls.Add(Me.LayerScrollPanel)
         Me.SplitContainer3.Panel1.Controls.Add(Me.Label3)
         '
         'SplitContainer3.Panel2
@@ -614,17 +614,17 @@ Partial Class MainForm
         Me.btnLayerAdd.TabIndex = 5
         Me.btnLayerAdd.UseVisualStyleBackColor = True
         '
-        'RayerScrollPanel
+        'LayerScrollPanel
         '
-        Me.RayerScrollPanel.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.LayerScrollPanel.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.RayerScrollPanel.AutoScroll = True
-        Me.RayerScrollPanel.Controls.Add(Me.LayerTable)
-        Me.RayerScrollPanel.Location = New System.Drawing.Point(0, 31)
-        Me.RayerScrollPanel.Name = "RayerScrollPanel"
-        Me.RayerScrollPanel.Size = New System.Drawing.Size(398, 188)
-        Me.RayerScrollPanel.TabIndex = 1
+        Me.LayerScrollPanel.AutoScroll = True
+        Me.LayerScrollPanel.Controls.Add(Me.LayerTable)
+        Me.LayerScrollPanel.Location = New System.Drawing.Point(0, 31)
+        Me.LayerScrollPanel.Name = "LayerScrollPanel"
+        Me.LayerScrollPanel.Size = New System.Drawing.Size(398, 188)
+        Me.LayerScrollPanel.TabIndex = 1
         '
         'LayerTable
         '
@@ -803,7 +803,7 @@ Partial Class MainForm
         Me.SplitContainer3.Panel2.ResumeLayout(False)
         CType(Me.SplitContainer3, System.ComponentModel.ISupportInitialize).EndInit()
         Me.SplitContainer3.ResumeLayout(False)
-        Me.RayerScrollPanel.ResumeLayout(False)
+        Me.LayerScrollPanel.ResumeLayout(False)
         CType(Me.barZoomSize, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Panel1.ResumeLayout(False)
         CType(Me.picCamouflage, System.ComponentModel.ISupportInitialize).EndInit()
@@ -826,7 +826,7 @@ Partial Class MainForm
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents btnDrawAll As System.Windows.Forms.Button
-    Friend WithEvents RayerScrollPanel As System.Windows.Forms.Panel
+    Friend WithEvents LayerScrollPanel As System.Windows.Forms.Panel
     Friend WithEvents LayerTable As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents picTransColor2 As System.Windows.Forms.PictureBox
     Friend WithEvents picTransColor1 As System.Windows.Forms.PictureBox
