@@ -36,7 +36,6 @@ Public Class PropertyForm
     Private blockMap As Bitmap
 
     Private Class Domain
-        Inherits Object
         Public X As Integer
         Public Y As Integer
         Public Owner As Country
@@ -56,7 +55,6 @@ Public Class PropertyForm
     End Class
 
     Private Class Country
-        Inherits Object
         Public HomeLand As Domain
         Public Territory As New List(Of Domain)
         Public Name As String
