@@ -10,6 +10,8 @@ Public Class PatternTests
         Dim p = Layer("レイヤー1").LayerForm.GetPropertyForm
         p.cmbLayerType.SelectedValue = 3
         p.ColorBox.BackColor = Color.FromArgb(0, 90, 0)
+        ' The file dialog starts in an empty folder (see ChooseFile).
+        Main.MyConfig.PatternDirectory = EmptyFolder()
         Return p
     End Function
 
